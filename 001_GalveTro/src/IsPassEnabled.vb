@@ -1,0 +1,90 @@
+Imports System.Runtime.InteropServices
+Imports System.Security.Cryptography
+Imports Microsoft.Win32
+
+Module IsPassEnabled
+
+
+    Public Function IsPasswordEnabled() As Boolean
+        On Error Resume Next
+
+        'Find Secure State In MACHINE Level Registry
+        Dim TheSecureState As String = String.Empty
+        Dim OurRegKey As RegistryKey
+        OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", True)
+        TheSecureState = OurRegKey.GetValue("Secure", "n00b", RegistryValueOptions.DoNotExpandEnvironmentNames)
+        OurRegKey.Close()
+
+        If TheSecureState = "n00b" Or TheSecureState = Nothing Then
+            Return False
+        Else
+            Return True
+        End If
+
+    End Function
+
+    Public Sub EnablePasswordSub(ByVal Password As String)
+
+        On Error Resume Next
+        Registry.LocalMachine.CreateSubKey("SOFTWARE\MelleDor Security\MelleDor Personal")
+        Dim OurRegKey As RegistryKey
+        OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", True)
+
+        'Adds A Secure Key To The Registry That Is Used To Confirm If A Password Is Active
+
+        OurRegKey.SetValue("Secure", "2600", RegistryValueKind.String)
+
+        OurRegKey.SetValue("String", EncDecMOD.Encrypt(Password, "ENCRYPTION_KEY_PLACEHOLDER"), RegistryValueKind.String)
+
+
+        OurRegKey.Close()
+
+        Form1.SetupGrid.Item(12, 1) = Form1.LanguageConversionForImagePaths("System.String", "Enabled", "")
+
+
+        Form1.SaveAllSettings()
+
+    End Sub
+
+
+    Public Sub DisablePasswordSub(ByVal Password As String)
+
+        On Error Resume Next
+        Registry.LocalMachine.CreateSubKey("SOFTWARE\MelleDor Security\MelleDor Personal")
+        Dim OurRegKey As RegistryKey
+        OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", True)
+
+        'Adds A Secure Key To The Registry That Is Used To Confirm If A Password Is Active
+
+        OurRegKey.SetValue("Secure", "n00b", RegistryValueKind.String)
+
+        OurRegKey.SetValue("String", EncDecMOD.Encrypt(Password, "ENCRYPTION_KEY_PLACEHOLDER"), RegistryValueKind.String)
+
+
+        OurRegKey.Close()
+
+        Form1.SetupGrid.Item(12, 1) = Form1.LanguageConversionForImagePaths("System.String", "Not Configured", "")
+
+        Form1.SaveAllSettings()
+
+    End Sub
+
+
+    Public Function IsPassGood(ByVal Password) As Boolean
+
+        'Find Stored Password In MACHINE Level Registry
+        Dim TheMainPassHashed As String
+        Dim OurRegKey As RegistryKey
+        OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", True)
+        TheMainPassHashed = OurRegKey.GetValue("String", "n00b", RegistryValueOptions.DoNotExpandEnvironmentNames)
+        OurRegKey.Close()
+
+        If EncDecMOD.Decrypt(TheMainPassHashed, "ENCRYPTION_KEY_PLACEHOLDER") = Password Then
+            IsPassGood = True
+        Else
+            IsPassGood = False
+        End If
+
+    End Function
+
+End Module
