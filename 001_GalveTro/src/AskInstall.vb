@@ -9,6 +9,22 @@ Public Class AskInstall
     End Sub
 
     ''' <summary>
+    ''' Shows what the service reported about the possible installer and starts the timer that
+    ''' copies Form1's progress values into the bar.
+    ''' </summary>
+    Private Sub AskInstall_Load(ByVal sender As Object, ByVal e As EventArgs)
+        On Error Resume Next
+        Form1.CancelFileCheck = False
+        AskInstallText.Text = MiddleMan.AskInstallDescription
+        AskInstallCompany.Text = MiddleMan.AskInstallCompany
+        TheFile.Text = Path.GetFileName(Replace(MiddleMan.AskLastInstallerPath, Chr(34), Nothing))
+        TheRiskLabel.Text = MiddleMan.AskInstallCertified
+        UploadProgress.Value = 0
+        Me.TopMost = True
+        oTimer = New System.Threading.Timer(AddressOf OnTimedEvent, Nothing, 100, 100)
+    End Sub
+
+    ''' <summary>
     ''' This runs on a thread-pool thread and copies Form1's shared progress values into the bar.
     ''' </summary>
     Private Sub OnTimedEvent(ByVal state As Object)
@@ -105,7 +121,7 @@ Public Class AskInstall
     ''' Suffixes are tested from the right. Setting i to the length ends the loop at the first
     ''' match. With no match, the whole string is returned, trimmed.
     ''' </summary>
-    Private Function ReadToCharFromRight(ByVal LookForThisChar As String, ByVal TheString) As Object
+    Private Function ReadToCharFromRight(ByVal LookForThisChar As String, ByVal TheString As Object) As Object
         On Error Resume Next
         If InStr(CStr(TheString), ":") Then LookForThisChar = ":"
         If InStr(CStr(TheString), "\\") Then LookForThisChar = "\"

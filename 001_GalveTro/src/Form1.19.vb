@@ -64,7 +64,7 @@ Partial Public Class Form1
         s4 = Split(QuarantinedGrid(QuarantinedGrid.RowSel, 3), "!*!")
         s0 = s4(0) & "_"
         s1 = "." & s4(1)
-        s2 = ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
+        s2 = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
         qfrom = InstallDirIS & "Quarantine\" & s0 & Replace(s2, s1, ".qar")
         ' The row is removed and Quar.dat saved even if Kill fails, because On Error Resume Next
         ' skips the failure.
@@ -89,7 +89,7 @@ Partial Public Class Form1
             s4 = Split(QuarantinedGrid(i, 3), "!*!")
             s0 = s4(0) & "_"
             s1 = "." & s4(1)
-            s2 = ReadToCharFromRight("\", QuarantinedGrid(i, 1))
+            s2 = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(i, 1))
             qfrom = InstallDirIS & "Quarantine\" & s0 & Replace(s2, s1, ".qar")
             qto = QuarantinedGrid(i, 1)
             ' File.Move fails if the target already exists. The failure is skipped and the loop
@@ -114,7 +114,7 @@ Partial Public Class Form1
         s0 = s4(0) & "_"
         s1 = "." & s4(1)
 
-        su = ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
+        su = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
         qfrom = InstallDirIS & "Quarantine\" & s0 & Replace(su, s1, ".qar")
         qto = QuarantinedGrid(QuarantinedGrid.RowSel, 1)
         ' If the move fails, the row is still removed and saved, because errors fall through.

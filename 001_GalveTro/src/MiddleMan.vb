@@ -298,7 +298,7 @@ Public Class MiddleMan
 
 
     End Sub
-    Private Shared Function ReadToCharFromRight(ByVal LookForThisChar As String, ByVal TheString As String) As String
+    Friend Shared Function ReadToCharFromRight(ByVal LookForThisChar As String, ByVal TheString As String) As String
         On Error Resume Next
         Dim ReturnString As String = Nothing
         Dim Counter As Integer = 0
