@@ -1,0 +1,43 @@
+Imports System.IO
+Imports C1.Win.C1FlexGrid
+
+''' <summary>
+''' The program's start: the main form as MyApplication makes it, and the grids' data files.
+''' </summary>
+<TestFixture>
+Public Class StartTests
+    ''' <summary>
+    ''' Shows the default Form1 as OnCreateMainForm does, once for every test of this assembly.
+    ''' </summary>
+    Public Shared Function MainForm() As Form1
+        Dim Main As Form1 = GalveTro.My.MyProject.Forms.Form1
+        If Not Main.Visible Then
+            Main.Show()
+            Application.DoEvents()
+        End If
+        Return Main
+    End Function
+
+    <Test>
+    Public Sub StartSetsInstallFolderAndBuildsSettingsGrid()
+        Dim Main As Form1 = MainForm()
+        Assert.AreEqual(Application.StartupPath & "\", Form1.InstallDirIS)
+        Assert.IsNotEmpty(Form1.TheIPCName)
+        ' Header and setting rows 0-18 of BuildSetupGrid.
+        Assert.AreEqual(19, Main.SetupGrid.Rows.Count)
+        Assert.AreEqual("English", CStr(Main.SetupGrid(4, 1)))
+    End Sub
+
+    <Test>
+    Public Sub WhitelistRowIsSavedToWlDatAndLoadsBack()
+        MainForm()
+        Dim Hash As String = Guid.NewGuid.ToString("N").ToUpper
+        AddToWhitelistGrid.WriteToWhitelistGrid("tool.exe", "C:\Tools\tool.exe", Hash, True, "Allow")
+        Dim Loaded As New C1FlexGrid
+        Loaded.LoadGrid(Form1.InstallDirIS & "wl.dat", FileFormatEnum.Binary, FileFlags.None)
+        Dim Last As Integer = Loaded.Rows.Count - 1
+        Assert.AreEqual("tool.exe", Loaded(Last, 0))
+        Assert.AreEqual(Hash, Loaded(Last, 2))
+        Assert.AreEqual("Allow", Loaded(Last, 4))
+    End Sub
+End Class
