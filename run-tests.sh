@@ -8,6 +8,7 @@ if ! command -v mono-service >/dev/null || ! command -v xvfb-run >/dev/null; the
     libmono-system-runtime4.0-cil libmono-system-management4.0-cil libmono-system-web4.0-cil \
     libmono-system-serviceprocess4.0-cil mono-4.0-service xvfb trayer xdotool >/dev/null
 fi
+bash ./set-hosts.sh
 dotnet build tests/Tests.vbproj -nologo -v q
 dotnet build stubs/Servers/Servers.vbproj -nologo -v q
 cd bin

@@ -1,0 +1,13 @@
+#!/bin/bash
+# Starts the program as a user would: server names on this machine, the server stand-ins, a
+# notification area for the tray icons (under Xvfb when there is no display), then melledor.exe.
+cd "$(dirname "$0")"
+bash ./set-hosts.sh
+mono bin/servers/stub-servers.exe gateway updates licence &
+if [ -z "$DISPLAY" ]; then
+  export DISPLAY=:99
+  Xvfb :99 -screen 0 1280x1024x24 & sleep 1
+fi
+trayer --edge bottom --align right --widthtype pixel --width 100 --height 24 --transparent false &
+sleep 1
+cd bin && MONO_IOMAP=all exec mono melledor.exe "$@"
