@@ -211,7 +211,7 @@ Namespace C1.Win.C1FlexGrid
 
         Public Sub New()
             Rows.Grid = Me : Cols.Grid = Me
-            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.UserPaint, True)
+            SetStyle(ControlStyles.AllPaintingInWmPaint Or ControlStyles.OptimizedDoubleBuffer Or ControlStyles.ResizeRedraw Or ControlStyles.UserPaint Or ControlStyles.SupportsTransparentBackColor, True)
             AutoScroll = True
             Cols.Count = 10 : Rows.Count = 50
         End Sub
