@@ -18,6 +18,7 @@ Public Class Runner
         Dim Result As ITestResult = TestRunner.Run(New Runner(), Filter)
         Report(Result)
         Console.WriteLine("{0} passed, {1} failed, {2} skipped", Result.PassCount, Result.FailCount, Result.SkipCount + Result.InconclusiveCount)
+        Environment.Exit(Result.FailCount)
         Return Result.FailCount
     End Function
 

@@ -449,10 +449,10 @@ SkipThisFile:
 SkipExitIf:
 
         SyncLock obj
-            ' BuildList is keyed by uppercase path, with the uppercase hash as its value. The
-            ' Contains check keeps a repeated path from throwing in Add.
+            ' BuildList is keyed by path, compared without case, with the uppercase hash as its
+            ' value. The Contains check keeps a repeated path from throwing in Add.
             If Form1.LockClass.BuildList.Contains(UCase(ScanThisFile)) = False Then
-                Form1.LockClass.BuildList.Add(UCase(ScanThisFile), UCase(MD5thisFile))
+                Form1.LockClass.BuildList.Add(ScanThisFile, UCase(MD5thisFile))
             End If
         End SyncLock
 
@@ -498,7 +498,7 @@ CheapSkateSkip:
 
             System.Threading.Interlocked.Increment(SpawnedThreads)
             Dim x As New DataHolder
-            x.Data = UCase(Form1.LockClass.BuildList.GetKey(BuildListIterator))
+            x.Data = Form1.LockClass.BuildList.GetKey(BuildListIterator)
             Form1.OnFile = x.Data.ToString
             OnCount = OnCount + 1
             System.Threading.ThreadPool.QueueUserWorkItem(New WaitCallback(AddressOf ScanWorker), x)

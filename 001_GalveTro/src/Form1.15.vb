@@ -276,6 +276,7 @@ Partial Public Class Form1
                         Try
                             Dim DidDownloadMainExe As Boolean = DownloadChunks(HomeUpdatesLocation & "/" & LCase(UpdateFile), UpdateStatus, InstallDirIS & "Updates\" & UpdateFile)
                             If DidDownloadMainExe = False Then
+                                Try : ServiceController.Start() : Catch : End Try
                                 GoTo UpdateFinished
                             End If
                         Catch : End Try

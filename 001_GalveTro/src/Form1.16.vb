@@ -185,7 +185,7 @@ Partial Public Class Form1
     ''' This only asks the IPC peer to start a restore point and does not wait for it.
     ''' </summary>
     Sub SetRestoreThread()
-        MiddleManSend.SetText("StartRestorePoint")
+        MiddleManSend.SetText(TheIPCName & "|StartRestorePoint")
     End Sub
     Private Sub CleanupNOW()
         ' With Resume Next, a failed move, delete or kill does not stop the loop. The Dir and
@@ -283,7 +283,7 @@ Partial Public Class Form1
                 ' The host on the other side of MiddleManSend is also told to kill the file. The
                 ' local delete is only checked afterwards through File.Exists.
                 File.Delete(DirPath)
-                MiddleManSend.SetText("KillFile=" & DirPath)
+                MiddleManSend.SetText(TheIPCName & "|KillFile=" & DirPath)
                 If File.Exists(DirPath) = True Then
 
                     For Each process2 As Process In Process.GetProcesses
@@ -302,7 +302,7 @@ Partial Public Class Form1
                     Else
 
                         Kill(DirPath)
-                        MiddleManSend.SetText("KillFile=" & DirPath)
+                        MiddleManSend.SetText(TheIPCName & "|KillFile=" & DirPath)
 
                         If Dir(DirPath) <> "" Then
                             MoveFileEx(DirPath, InstallDirIS & "Quarantine\Cleanup" & Random1 & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
@@ -327,7 +327,7 @@ Partial Public Class Form1
 
                             SetAttr(DirPath, vbNormal)
                             Kill(DirPath)
-                            MiddleManSend.SetText("KillFile=" & DirPath)
+                            MiddleManSend.SetText(TheIPCName & "|KillFile=" & DirPath)
                             If IsRunningStill(DirPath) Then
                                 MoveFileEx(DirPath, InstallDirIS & "Quarantine\" & Random1 & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
                                 lwargh = True

@@ -14,7 +14,7 @@ Partial Public Class Form1
             For Each deletefile In FilesFound
                 ' The service is sent "KillFile=" plus the full path (GetFiles returns full paths)
                 ' before the local delete, whether or not that delete then works.
-                MiddleManSend.SetText("KillFile=" & deletefile)
+                MiddleManSend.SetText(TheIPCName & "|KillFile=" & deletefile)
                 FileSystem.Kill(deletefile)
             Next
         Catch ex As Exception
@@ -53,12 +53,12 @@ Partial Public Class Form1
         Me.WindowState = FormWindowState.Minimized
     End Sub
 
-    Private Sub CancelUpdate_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub CancelUpdate_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles CancelUpdates.MouseDown
         On Error Resume Next
 
     End Sub
 
-    Private Sub CancelUpdate_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CancelUpdate_MouseEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles CancelUpdates.MouseEnter
 
         On Error Resume Next
 
@@ -152,7 +152,7 @@ Partial Public Class Form1
     End Sub
 
 
-    Private Sub PauseScanButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PauseScanButton_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles PauseScanButton.MouseLeave
 
         On Error Resume Next
         If PauseScan = True Then

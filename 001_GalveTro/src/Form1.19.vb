@@ -38,7 +38,7 @@ Partial Public Class Form1
         For Each FileFound In FilesFound
             ' Each path is sent as "KillFile=<path>" to the middleman before this process deletes
             ' the file.
-            MiddleManSend.SetText("KillFile=" & FileFound)
+            MiddleManSend.SetText(TheIPCName & "|KillFile=" & FileFound)
             Kill(FileFound)
         Next
         ' Quar.dat is the saved quarantine grid. Deleting it before BuildQuarantinedEvents leaves
@@ -59,13 +59,13 @@ Partial Public Class Form1
         Dim s4
         Dim s0, s1, s2, qfrom As String : TheErrMsg = Nothing : qfrom = Nothing : s0 = Nothing : s1 = Nothing : s2 = Nothing
         ' Column 3 holds "prefix!*!ext" and column 1 the original path. For example, s4 = {"abc",
-        ' "exe"} and s2 = "foo.exe" give InstallDirIS & "Quarantine\abc_foo.qar". Every ".exe" in
-        ' s2 is replaced, not only the last one.
+        ' "exe"} and s2 = "foo.exe" give InstallDirIS & "Quarantine\abc_foo.qar": as CleanupNOW
+        ' named it, the last three characters become "qar".
         s4 = Split(QuarantinedGrid(QuarantinedGrid.RowSel, 3), "!*!")
         s0 = s4(0) & "_"
         s1 = "." & s4(1)
         s2 = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
-        qfrom = InstallDirIS & "Quarantine\" & s0 & Replace(s2, s1, ".qar")
+        qfrom = InstallDirIS & "Quarantine\" & s0 & Mid(s2, 1, Len(s2) - 3) & "qar"
         ' The row is removed and Quar.dat saved even if Kill fails, because On Error Resume Next
         ' skips the failure.
         QuarantinedGrid.RemoveItem(QuarantinedGrid.RowSel)
@@ -90,7 +90,7 @@ Partial Public Class Form1
             s0 = s4(0) & "_"
             s1 = "." & s4(1)
             s2 = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(i, 1))
-            qfrom = InstallDirIS & "Quarantine\" & s0 & Replace(s2, s1, ".qar")
+            qfrom = InstallDirIS & "Quarantine\" & s0 & Mid(s2, 1, Len(s2) - 3) & "qar"
             qto = QuarantinedGrid(i, 1)
             ' File.Move fails if the target already exists. The failure is skipped and the loop
             ' continues.
@@ -115,7 +115,7 @@ Partial Public Class Form1
         s1 = "." & s4(1)
 
         su = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
-        qfrom = InstallDirIS & "Quarantine\" & s0 & Replace(su, s1, ".qar")
+        qfrom = InstallDirIS & "Quarantine\" & s0 & Mid(su, 1, Len(su) - 3) & "qar"
         qto = QuarantinedGrid(QuarantinedGrid.RowSel, 1)
         ' If the move fails, the row is still removed and saved, because errors fall through.
         File.Move(qfrom, qto)

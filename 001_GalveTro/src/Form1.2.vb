@@ -38,7 +38,7 @@ Public Shared ScanIsRunning As Boolean = False
 Public Shared ThreatsArray As New System.Collections.SortedList
 Public Shared ThreatResult As String = ""
 Public Shared ScanGateways As New Microsoft.VisualBasic.Collection
-Public Shared ScanUsing As New Microsoft.VisualBasic.Collection
+Public Shared ScanUsing As Microsoft.VisualBasic.Collection = WhitelistScanFile.ScanUsing
 Public Shared TheModules As New Microsoft.VisualBasic.Collection
 Public Shared PasswordVerified As Boolean = False
 Public Shared HomeUpdatesLocation As String = "http://updates.example:7000"

@@ -155,7 +155,7 @@ Partial Public Class Form1
             TheTime = TimeConvert.ConvertTime(TheTime)
         End If
         Dim TheDay As String = IniFile.GetString("Schedule", "Date", "")
-        Dim TheType As String = IniFile.GetString("Schedule", "Type", "Quick")
+        Dim TheType As String = Replace(IniFile.GetString("Schedule", "Type", "Quick"), " Scan", "")
         Dim TheRepeat As String = IniFile.GetString("Schedule", "Repeat", "Weekly")
         Dim TheLast As String = IniFile.GetString("Schedule", "Last", "")
         Dim CheckLast As Object
@@ -453,8 +453,8 @@ Partial Public Class Form1
             Exit Sub
         End If
         Call StartMD5Scan(True)  ' find and block  known threats
-        ' On a Discovery first run, BuildList is cleared so only the MD5 pass runs.
-        If FirstRunForm.FirstRunBool = "Discovery" Then
+        ' On a first run, BuildList is cleared so only the MD5 pass runs.
+        If FirstRunForm.FirstRunBool = True Then
             Form1.LockClass.BuildList.Clear()
         End If
         If Form1.LockClass.BuildList.Count > 0 Then Call StartFileScan()

@@ -15,7 +15,7 @@ Partial Public Class Form1
     ''' class.
     ''' </summary>
     Public Class LockClass
-        Public Shared BuildList As New SortedList
+        Public Shared BuildList As New SortedList(StringComparer.OrdinalIgnoreCase)
         Public Shared TheCacheResults As New SortedList
     End Class
 

@@ -26,6 +26,12 @@ Partial Public Class Form1
         BuildSetupGrid()
         LoadAllSettings()
         FirstRun()
+        ' Started with a folder (the right-click command rc.exe "%1"): scan that folder.
+        If My.Application.CommandLineArgs.Count > 0 AndAlso Directory.Exists(My.Application.CommandLineArgs(0)) Then
+            ScanTheseFolders = My.Application.CommandLineArgs(0)
+            RightClickScan = True
+            BeginInvoke(New MethodInvoker(AddressOf FolderScanOnDemand))
+        End If
     End Sub
 
     ''' <summary>
@@ -105,5 +111,40 @@ Partial Public Class Form1
         MiddleManSend = CType(Activator.GetObject(GetType(IMiddleman), "ipc://bps_comm_pipe_comm/MiddleMan.rem"), IMiddleman)
         channel = New IpcChannel(props, New BinaryClientFormatterSinkProvider(), New BinaryServerFormatterSinkProvider())
         ChannelServices.RegisterChannel(channel, False)
+    End Sub
+
+    ''' <summary>
+    ''' Links to the service once, then shows each notice MiddleMan.ShowNotify left in NotifiedInfo
+    ''' ("title^program") in BlockedItemForm; a blocked program's notice offers Allow and Deny.
+    ''' </summary>
+    Private Sub CheckIPC_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles CheckIPC.Tick
+        On Error Resume Next
+        If IPCCheck = True Then
+            IPCCheck = False
+            SetupIPCServer()
+        End If
+        If NotifiedInfo = Nothing Or BlockedItemForm.Visible = True Then Exit Sub
+        Dim Notice As String() = Split(NotifiedInfo, "^")
+        NotifiedInfo = Nothing
+        Dim WasBlocked As Boolean = Notice(0) = LanguageConversionForImagePaths("System.String", "Application Blocked", "")
+        BlockedItemForm.Close()
+        BlockedItemForm.Show()
+        With BlockedItemForm
+            .NotifiedHappened.Text = Notice(0)
+            .NotifyTextCaption.Text = Notice(1)
+            .PublisherTxt.Text = PublisherTxtVar
+            .DescriptionTxt.Text = DescriptionTxtVar
+            .LocationHolder.Text = LocationTxtVar
+            .HashHolder.Text = HashTxtVar
+            .CommandLineHolder.Text = TheCommandLine
+            If PublisherTxtVar = LanguageConversionForImagePaths("System.String", "Invalid Certificate!", "") Then .RiskLabel.Text = "Invalid Certificate"
+            .RiskLabel.Visible = WasBlocked
+            .AllowAppNotify.Visible = WasBlocked
+            .DenyAppNotify.Visible = WasBlocked
+            .NetAttackLabel.Visible = PublisherTxtVar = "NetworkAttackBlocked"
+            .VulnStop.Visible = PublisherTxtVar = "VulnAttackBlocked"
+        End With
+        HideNF.Enabled = False
+        HideNF.Enabled = True
     End Sub
 End Class

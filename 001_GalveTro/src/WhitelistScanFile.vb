@@ -477,7 +477,7 @@ EndFunction:
         On Error Resume Next
         Static Generator As System.Random = New System.Random(Now.Millisecond)
         Dim LastScanServerCount As Integer
-        LastScanServerCount = Generator.Next(1, ScanUsing.Count)
+        LastScanServerCount = Generator.Next(1, ScanUsing.Count + 1)
 
         Return ScanUsing.Item(LastScanServerCount)
 

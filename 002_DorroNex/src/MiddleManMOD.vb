@@ -24,12 +24,13 @@ Public Class MiddleManMOD
                 Service1.SaveIniSettings()
                 Service1.SendMessage(Pipe, "ModeIn=" & Service1.CurrentMode)
             Case "WhatMode"
-                Service1.SendMessage(Pipe, "ModeIn=" & Service1.CurrentMode)
+                Service1.SendMessage(Pipe, "ModeIn=" & If(Service1.CurrentMode = "Stopped", "Disabled", Service1.CurrentMode))
             Case "En"
                 Service1.LoadIniSettings()
             Case "Dis"
                 Service1.CurrentMode = "Stopped"
             Case "GetLearnedBlockedNum"
+                Service1.LearnedProcsNum = Service1.LearnedProcCollection.Count
                 Service1.SendMessage(Pipe, "NumLearned=" & Service1.LearnedProcsNum)
                 Service1.SendMessage(Pipe, "NumBlocked=" & Service1.BlockedProcsNum)
             Case "IsInjected"

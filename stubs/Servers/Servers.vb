@@ -6,6 +6,8 @@ Module Servers
     Sub Main(ByVal Args() As String)
         For Each Name As String In Args
             Select Case Name
+                Case "scangate" : ScanGateway.Start()
+                Case "updates" : UpdateServer.Start()
             End Select
         Next
         Thread.Sleep(Timeout.Infinite)
