@@ -424,7 +424,7 @@ Namespace C1.Win.C1FlexGrid
                 For c As Integer = 0 To Cols.Count - 1
                     If Not Cols(c).Visible Then Continue For
                     Dim b As Rectangle = CellBounds(r, c)
-                    If Not b.IntersectsWith(e.ClipRectangle) Then Continue For
+                    If b.Height <= 0 OrElse Not b.IntersectsWith(e.ClipRectangle) Then Continue For
                     Dim cell As Cell = Rows(r).Cells(c)
                     Dim st As CellStyle = If(cell.Style, Styles.Normal)
                     Dim back As Color = If(st.BackColor.IsEmpty, If(r < Rows.Fixed, SystemColors.Control, BackColor), st.BackColor)
