@@ -136,7 +136,7 @@ Module AddToWhitelistGrid
 
         Try
 
-            Dim Lines As New List(Of String)(System.IO.File.ReadAllLines(Form1.InstallDirIS & "bp_bl.dat"))
+            Dim Lines As New List(Of String)(If(System.IO.File.Exists(Form1.InstallDirIS & "bp_bl.dat"), System.IO.File.ReadAllLines(Form1.InstallDirIS & "bp_bl.dat"), New String() {}))
             Dim i As Integer = 0
             For i = 0 To ArrayToAdd.Count - 1
                 If Lines.IndexOf(ArrayToAdd.Item(i)) = -1 Then
@@ -157,7 +157,7 @@ Module AddToWhitelistGrid
 
         Try
 
-            Dim Lines As New List(Of String)(System.IO.File.ReadAllLines(Form1.InstallDirIS & "bp_a.dat"))
+            Dim Lines As New List(Of String)(If(System.IO.File.Exists(Form1.InstallDirIS & "bp_a.dat"), System.IO.File.ReadAllLines(Form1.InstallDirIS & "bp_a.dat"), New String() {}))
             Dim i As Integer = 0
             For i = 0 To ArrayToAdd.Count - 1
                 If Lines.IndexOf(ArrayToAdd.Item(i)) = -1 Then

@@ -216,8 +216,7 @@ Partial Public Class Form1
                                 AddToWhitelistGrid.WriteToWhitelistGrid(System.IO.Path.GetFileName([Each]), [Each], TheMD5, False, LanguageConversionForImagePaths("System.String", "Allow", ""))
 
                                 ' Each accepted hash is appended as its own line. LoadWL splits
-                                ' the file on vbNewLine, so the one-hash-per-line format must
-                                ' stay.
+                                ' the file into lines, so the one-hash-per-line format must stay.
                                 TheReg = New StreamWriter(InstallDirIS & "bp_a.dat", True)
                                 TheReg.WriteLine(TheMD5)
                                 TheReg.Close()
@@ -320,8 +319,7 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' Returns the lines of bp_a.dat, including a trailing empty entry when the file ends with a
-    ''' newline. When the file is missing or cannot be read, the function ends without a return
-    ''' value and yields Nothing.
+    ''' newline. When the file is missing or cannot be read, the list is empty.
     ''' </summary>
     Private Function LoadWL() As String()
         Try
@@ -330,10 +328,11 @@ Partial Public Class Form1
                 myReader = New StreamReader(InstallDirIS & "bp_a.dat")
                 Dim LoadWL2 As String = myReader.ReadToEnd
                 myReader.Close()
-                Return Split(LoadWL2, vbNewLine)
+                Return Split(Replace(LoadWL2, vbCr, ""), vbLf)
             End If
         Catch
         End Try
+        Return New String() {}
     End Function
 
 
