@@ -11,6 +11,7 @@ fi
 bash ./set-hosts.sh
 dotnet build tests/Tests.vbproj -nologo -v q
 dotnet build stubs/Servers/Servers.vbproj -nologo -v q
+dotnet build stubs/HookClient/HookClient.vbproj -nologo -v q
 cp /usr/lib/mono/4.5/mono-service.exe bin/
 cd bin
 export MONO_IOMAP=all

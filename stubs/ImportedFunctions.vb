@@ -84,6 +84,26 @@ Public Module ImportedFunctions
         End While
     End Sub
 
+    ' What the hook does when a program starts: posts the launch record (parent!*!target!*!allow
+    ' queue!*!deny queue!*!command line!*!!*!session!*!special) to the service's request queue and
+    ' waits for the answer queue it opens: "allowed", "denied", or "" when none comes in time.
+    Public Function PostLaunchRequest(ByVal parent As String, ByVal target As String, ByVal commandLine As String, ByVal timeout As Integer) As String
+        Dim id As String = Guid.NewGuid().ToString("N")
+        Dim allow As String = "Allow" & id, deny As String = "Deny" & id
+        File.WriteAllText(Path.Combine(QueueFolder("CheckRequest"), id & ".req"), String.Join("!*!", parent, target, allow, deny, commandLine, "", "1", "0"))
+        Dim until As Date = Now.AddMilliseconds(timeout)
+        While Now < until
+            For Each answer As String In {allow, deny}
+                If Directory.Exists(QueueFolder(answer)) Then
+                    File.WriteAllText(Path.Combine(QueueFolder(answer), id & ".req"), "")
+                    Return If(answer = allow, "allowed", "denied")
+                End If
+            Next
+            Thread.Sleep(20)
+        End While
+        Return ""
+    End Function
+
     ' Stands in for injecting the hook into every process: the hook is up while the request
     ' queue the service opened exists.
     Private Function InjectHook() As Boolean

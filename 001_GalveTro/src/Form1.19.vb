@@ -134,6 +134,7 @@ Partial Public Class Form1
             If SubscriptTimeText.Text <> LanguageConversionForImagePaths("System.String", "EXPIRED", "") Then
                 SubscriptPic.BackgroundImage = My.Resources.red_x_small
                 SubscriptTimeText.Text = LanguageConversionForImagePaths("System.String", "EXPIRED", "")
+                Subscription.Show()
                 ProtectionStatusBig.BackgroundImage = My.Resources.red_X_big
                 Disable_Enable.Text = LanguageConversionForImagePaths("System.String", "Enable Protection", "")
                 MiddleManSend.SetText(TheIPCName & "|Dis")
@@ -161,6 +162,7 @@ Partial Public Class Form1
             If SubscriptTimeText.Text <> LanguageConversionForImagePaths("System.String", "EXPIRED", "") Then
                 SubscriptPic.BackgroundImage = My.Resources.red_x_small
                 SubscriptTimeText.Text = LanguageConversionForImagePaths("System.String", "EXPIRED", "")
+                Subscription.Show()
                 ProtectionStatusBig.BackgroundImage = My.Resources.red_X_big
                 Disable_Enable.Text = LanguageConversionForImagePaths("System.String", "Enable Protection", "")
                 MiddleManSend.SetText(TheIPCName & "|Dis")
@@ -186,6 +188,7 @@ Partial Public Class Form1
                 If (CDbl(DaysRemainingS) < 15) Then
                     SubscriptPic.BackgroundImage = My.Resources.red_x_small
                     SubscriptTimeText.Text = LanguageConversionForImagePaths("System.String", "Expires in ", "") & DaysRemainingS & LanguageConversionForImagePaths("System.String", " Days ", "")
+                    Subscription.Show()
                     ProtectionStatusBig.BackgroundImage = My.Resources.checkbig
                     Disable_Enable.Text = LanguageConversionForImagePaths("System.String", "Disable Protection", "")
                     MiddleManSend.SetText(TheIPCName & "|En")

@@ -8,6 +8,7 @@ Module Servers
             Select Case Name
                 Case "scangate" : ScanGateway.Start()
                 Case "updates" : UpdateServer.Start()
+                Case "licence" : LicencePortal.Start()
             End Select
         Next
         Thread.Sleep(Timeout.Infinite)

@@ -1,0 +1,85 @@
+Imports System.IO
+Imports System.Net.Sockets
+Imports System.Reflection
+
+''' <summary>
+''' Registration against the licence portal stand-in, which refuses everything, and the expiry
+''' that follows from having no licence.
+''' </summary>
+<TestFixture>
+Public Class LicenceTests
+    Private Portal As Process
+    Private ReadOnly SysDat As String = Path.Combine(Application.StartupPath, "sys.dat")
+
+    <OneTimeSetUp>
+    Public Sub StartPortal()
+        Portal = Process.Start(New ProcessStartInfo("mono", "servers/stub-servers.exe updates licence") With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False})
+        For Try1 As Integer = 1 To 100
+            Try
+                Using Probe As New TcpClient("127.0.0.1", 80)
+                End Using
+                Exit For
+            Catch ex As SocketException
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub StopPortal()
+        Portal.Kill()
+        Portal.WaitForExit()
+        File.Delete(SysDat)
+    End Sub
+
+    Private Shared Function Signup() As SignupForm
+        StartTests.MainForm()
+        Dim Form As SignupForm = GalveTro.My.MyProject.Forms.SignupForm
+        Form.Show()
+        Return Form
+    End Function
+
+    Private Shared Sub Click(ByVal Form As SignupForm, ByVal Handler As String)
+        GetType(SignupForm).GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, New Object() {Form, EventArgs.Empty})
+    End Sub
+
+    <Test>
+    Public Sub EmailAccountLoginAndKeyAreRefusedAndNothingIsRegistered()
+        Dim Form As SignupForm = Signup()
+        Form.SignupEmail.Text = "nobody"
+        Click(Form, "Page1OK_Click")
+        Assert.AreEqual("Please enter a valid email address", Form.ttHint.ToolTipTitle)
+        Form.SignupEmail.Text = "user@mail.example"
+        Click(Form, "Page1OK_Click")
+        Assert.IsTrue(Form.Page2.Visible)
+
+        Form.SignupFirstName.Text = "Ann" : Form.SignupLastName.Text = "Lee"
+        Form.SignupPassword.Text = "pw" : Form.SignupPassword2.Text = "pw"
+        Click(Form, "Page2OK_Click")
+        Assert.IsTrue(Form.Page2.Visible)
+
+        Form.LoginEmail.Text = "user@mail.example" : Form.LoginPassword.Text = "pw"
+        Click(Form, "Page3OK_Click")
+        Assert.AreEqual("Invalid password, please try again", Form.ttHint.ToolTipTitle)
+        Dim Ini As String = Path.Combine(Application.StartupPath, "Settings.ini")
+        Assert.IsFalse(File.Exists(Ini) AndAlso File.ReadAllText(Ini).Contains("UserReg=True"))
+
+        Form.Buy.Checked = False : Form.Trial.Checked = False
+        Form.KeyField.Text = "ABCD-EFGH-IJKL"
+        Click(Form, "Page4OK_Click")
+        Assert.AreEqual("This key appears to be invalid", Form.ttHint.ToolTipTitle)
+        Assert.IsTrue(WriteReadKey.AmIExpired())
+        Form.Close()
+    End Sub
+
+    <Test>
+    Public Sub WithoutSysDatItIsExpiredAndSubscriptionPopupShows()
+        Dim Main As Form1 = StartTests.MainForm()
+        File.Delete(SysDat)
+        Main.SubscriptTimeText.Text = ""
+        Main.KeyTimer_Tick(Main, EventArgs.Empty)
+        Assert.AreEqual(Form1.LanguageConversionForImagePaths("System.String", "EXPIRED", ""), Main.SubscriptTimeText.Text)
+        Assert.IsTrue(GalveTro.My.MyProject.Forms.Subscription.Visible)
+        GalveTro.My.MyProject.Forms.Subscription.Close()
+    End Sub
+End Class

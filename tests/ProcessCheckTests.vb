@@ -1,0 +1,87 @@
+Imports System.IO
+Imports DorroNex
+
+''' <summary>
+''' The service's check of each program start, as the hook hands it over: a launch record posted to
+''' the request queue that the service opened, through TheRealCallback and OwnThread, answered by
+''' the queue it opens (allowed or denied). Paths are upper case, as the service makes them.
+''' </summary>
+<TestFixture>
+Public Class ProcessCheckTests
+    Private Const Folder As String = "/HOOKTESTS/"
+    Private Check As Service1
+    Private Program As String
+
+    <OneTimeSetUp>
+    Public Sub OpenRequestQueue()
+        StartTests.MainForm()
+        Directory.CreateDirectory(Folder)
+        Check = New Service1
+        Service1.InstallDirIS = Folder
+        ImportedFunctions.CreateIPC("CheckRequest" & vbNullChar, AddressOf Check.TheRealCallback)
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub CloseRequestQueue()
+        ImportedFunctions.DestroyIPC("CheckRequest")
+        Directory.Delete(Folder, True)
+    End Sub
+
+    <SetUp>
+    Public Sub NewProgram()
+        Program = Folder & "APP" & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpper & ".EXE"
+        File.WriteAllText(Program, Program)
+        Service1.BlackProcCollection.Clear()
+        Service1.LearnedProcCollection.Clear()
+        Service1.MiddleManRec = New MiddleMan
+    End Sub
+
+    Private Function Launch(ByVal Mode As String, Optional ByVal Target As String = Nothing) As String
+        Service1.CurrentMode = Mode
+        Return ImportedFunctions.PostLaunchRequest("/BIN/BASH", If(Target, Program), "", 20000)
+    End Function
+
+    <Test>
+    Public Sub LockdownDeniesAnUnknownProgramAndCountsIt()
+        Dim Blocked As Long = Service1.BlockedProcsNum
+        Assert.AreEqual("denied", Launch("Lockdown"))
+        Assert.AreEqual(Blocked + 1, Service1.BlockedProcsNum)
+    End Sub
+
+    <Test>
+    Public Sub LearnedProgramIsAllowedAndBlacklistedOneDenied()
+        Dim Hash As String = MD5_ver2.MD5File2(Program)
+        Service1.LearnedProcCollection.Add(Hash, Hash)
+        Assert.AreEqual("allowed", Launch("Lockdown"))
+        Service1.BlackProcCollection.Add(Hash, Hash)
+        Assert.AreEqual("denied", Launch("Lockdown"), "the blacklist comes before the learned list")
+    End Sub
+
+    <Test>
+    Public Sub DiscoveryAllowsAndLearnsIntoBpADat()
+        Assert.AreEqual("allowed", Launch("Discovery"))
+        Assert.Contains(MD5_ver2.MD5File2(Program), File.ReadAllLines(Folder & "bp_a.dat"))
+    End Sub
+
+    <Test>
+    Public Sub InstallModeAllowsAndReportsTheInstalledProgram()
+        Assert.AreEqual("allowed", Launch("Install"))
+    End Sub
+
+    <Test>
+    Public Sub StoppedAllowsEvenABlacklistedProgram()
+        Dim Hash As String = MD5_ver2.MD5File2(Program)
+        Service1.BlackProcCollection.Add(Hash, Hash)
+        Assert.AreEqual("allowed", Launch("Stopped"))
+    End Sub
+
+    <Test>
+    Public Sub InstallerNameAsksTheProgram()
+        Dim Setup As String = Folder & "SETUP" & Path.GetFileName(Program)
+        File.Copy(Program, Setup)
+        MiddleMan.AskInstallVar = False
+        Launch("Lockdown", Setup)
+        Assert.IsTrue(MiddleMan.AskInstallVar)
+        Assert.AreEqual(Setup, MiddleMan.AskLastInstallerPath)
+    End Sub
+End Class
