@@ -10,4 +10,5 @@ if [ -z "$DISPLAY" ]; then
 fi
 trayer --edge bottom --align right --widthtype pixel --width 100 --height 24 --transparent false &
 sleep 1
+[ "$(id -u)" != 0 ] && export MONO_REGISTRY_PATH="$HOME/.mono/machine-registry"
 cd bin && MONO_IOMAP=all exec mono melledor.exe "$@"

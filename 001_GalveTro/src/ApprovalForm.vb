@@ -900,22 +900,6 @@ Public Class ApprovalForm
 
         Private strFilename As String
 
-        Private Declare Ansi Function GetPrivateProfileString Lib "kernel32.dll" Alias _
-                    "GetPrivateProfileStringA" (ByVal lpApplicationName As String, _
-                    ByVal lpKeyName As String, ByVal lpDefault As String, _
-                    ByVal lpReturnedString As System.Text.StringBuilder, _
-                    ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-
-        Private Declare Ansi Function WritePrivateProfileString Lib "kernel32.dll" Alias _
-                    "WritePrivateProfileStringA" (ByVal lpApplicationName As String, _
-                    ByVal lpKeyName As String, ByVal lpString As String, _
-                    ByVal lpFileName As String) As Integer
-
-        Private Declare Ansi Function GetPrivateProfileInt Lib "kernel32.dll" _
-                    Alias "GetPrivateProfileIntA" (ByVal lpApplicationName As String, _
-                    ByVal lpKeyName As String, ByVal nDefault As Integer, _
-                    ByVal lpFileName As String) As Integer
-
         Private Declare Function FlushPrivateProfileString Lib "kernel32.dll" _
                     Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As Integer, _
                     ByVal lpKeyName As Integer, ByVal lpString As Integer, _

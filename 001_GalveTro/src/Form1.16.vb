@@ -152,6 +152,8 @@ Partial Public Class Form1
             End If
         End If
 
+        If SetupGrid.RowSel = 4 Then LastLangSetting = SetupGrid(4, 1) : CheckLanguage.Enabled = True
+
         If SetupGrid.RowSel = 16 Then
             ' Rows 17 and 18 are shown only while the row 16 setting is "True".
             If SetupGrid.Item(16, 1) = "True" Then

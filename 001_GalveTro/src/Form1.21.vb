@@ -49,7 +49,7 @@ Partial Public Class Form1
                 NotifierEnabled.Dispose()
                 NotifierDisabled.Dispose()
 
-                Shell(InstallDirIS + "melledor.exe")
+                Shell(Application.ExecutablePath)
                 Me.Close()
                 End
             End If

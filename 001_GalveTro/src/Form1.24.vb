@@ -26,16 +26,6 @@ Partial Public Class Form1
     Public Class IniFile
         Private strFilename As String
 
-        Private Declare Ansi Function GetPrivateProfileString Lib "kernel32.dll" Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, _
-           ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, _
-           ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-
-        Private Declare Ansi Function WritePrivateProfileString Lib "kernel32.dll" Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, _
-        ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Integer
-
-        Private Declare Ansi Function GetPrivateProfileInt Lib "kernel32.dll" Alias "GetPrivateProfileIntA" (ByVal lpApplicationName As String, _
-        ByVal lpKeyName As String, ByVal nDefault As Integer, ByVal lpFileName As String) As Integer
-
         ''' <summary>
         ''' Same entry point as WritePrivateProfileStringA, but declared with Integer parameters so
         ''' that passing 0 sends null pointers. With section, key and value all null, the call

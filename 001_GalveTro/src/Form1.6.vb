@@ -74,7 +74,7 @@ Partial Public Class Form1
 
         SetupGrid.Item(7, 1) = MyIni.GetString("General", "Tamper", 0)
 
-        SetupGrid.Item(8, 1) = LanguageConversionForImagePaths("System.String", MyIni.GetString("General", "Password", "Not Configured"), "")
+        SetupGrid.Item(8, 1) = LanguageConversionForImagePaths("System.String", MyIni.GetString("Protection", "Password", "Not Configured"), "")
 
         SetupGrid.Item(9, 1) = MyIni.GetString("General", "Splash", True)
 
@@ -140,7 +140,7 @@ Partial Public Class Form1
 
         LastUpdate.Text = MyIni.GetString("LastUp", "Date", LanguageConversionForImagePaths("System.String", "Never", ""))
 
-        LastScanText.Text = MyIni.GetString("LastUp", "Date", LanguageConversionForImagePaths("System.String", "Never", ""))
+        LastScanText.Text = MyIni.GetString("LastScan", "Date", LanguageConversionForImagePaths("System.String", "Never", ""))
 
         MyIni = Nothing
 

@@ -13,30 +13,6 @@ Module WriteReadKey
         Private strFilename As String
 
 
-        Private Declare Function GetPrivateProfileString Lib "kernel32" _
-        Alias "GetPrivateProfileStringA" _
-        (ByVal lpApplicationName As String, _
-        ByVal lpKeyName As String, _
-        ByVal lpDefault As String, _
-        ByVal lpReturnedString As _
-        System.Text.StringBuilder, _
-        ByVal nSize As Int32, _
-        ByVal lpFileName As String) As Int32
-
-        Private Declare Function WritePrivateProfileString Lib "kernel32" _
-            Alias "WritePrivateProfileStringA" _
-        (ByVal lpApplicationName As String, _
-         ByVal lpKeyName As String, _
-         ByVal lpString As String, _
-         ByVal lpFileName As String) As Int32
-
-        Private Declare Function GetPrivateProfileInt Lib "kernel32" _
-         Alias "GetPrivateProfileIntA" _
-        (ByVal lpApplicationName As String, _
-         ByVal lpKeyName As String, _
-         ByVal nDefault As Int32, _
-         ByVal lpFileName As String) As Int32
-
         Private Declare Function FlushPrivateProfileString Lib "kernel32" _
          Alias "WritePrivateProfileStringA" _
         (ByVal lpApplicationName As Int32, _

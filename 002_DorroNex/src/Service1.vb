@@ -1972,24 +1972,6 @@ SKIPIT3:
         Private strFilename As String
 
         ' declare APIs
-        '  GetPrivateProfileString API
-        Private Declare Function GetPrivateProfileString Lib "kernel32.dll" _
-         Alias "GetPrivateProfileStringA" (ByVal lpApplicationName As String, _
-         ByVal lpKeyName As String, ByVal lpDefault As String, _
-         ByVal lpReturnedString As System.Text.StringBuilder, _
-         ByVal nSize As Integer, ByVal lpFileName As String) As Integer
-
-        '  WritePrivateProfileString  API
-        Private Declare Function WritePrivateProfileString Lib "kernel32.dll" _
-         Alias "WritePrivateProfileStringA" (ByVal lpApplicationName As String, _
-         ByVal lpKeyName As String, ByVal lpString As String, _
-         ByVal lpFileName As String) As Integer
-
-        '  GetPrivateProfileInt API
-        Private Declare Function GetPrivateProfileInt Lib "kernel32.dll" _
-           Alias "GetPrivateProfileIntA" (ByVal lpApplicationName As String, _
-           ByVal lpKeyName As String, ByVal nDefault As Integer, _
-           ByVal lpFileName As String) As Integer
 
         '  Wrap API and flush
         Private Declare Function FlushPrivateProfileString Lib "kernel32.dll" _
