@@ -3,7 +3,7 @@
 # notification area for the tray icons (under Xvfb when there is no display), then melledor.exe.
 cd "$(dirname "$0")"
 bash ./set-hosts.sh
-(cd bin/servers && exec mono stub-servers.exe scangate) &
+(cd bin/servers && exec mono stub-servers.exe scangate updates licence) &
 if [ -z "$DISPLAY" ]; then
   export DISPLAY=:99
   Xvfb :99 -screen 0 1280x1024x24 & sleep 1
