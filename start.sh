@@ -3,6 +3,7 @@
 # notification area for the tray icons (under Xvfb when there is no display), then melledor.exe.
 cd "$(dirname "$0")"
 bash ./set-hosts.sh
+mkdir -p bin/Quarantine/Cleanup bin/Updates   # folders the installer lays out
 (cd bin/servers && exec mono stub-servers.exe scangate updates licence) &
 if [ -z "$DISPLAY" ]; then
   export DISPLAY=:99
