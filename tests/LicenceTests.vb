@@ -13,10 +13,10 @@ Public Class LicenceTests
 
     <OneTimeSetUp>
     Public Sub StartPortal()
-        Portal = Process.Start(New ProcessStartInfo("mono", "servers/stub-servers.exe updates licence") With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False})
+        Portal = Process.Start(New ProcessStartInfo("mono", "servers/stub-servers.exe updates licence scangate") With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False})
         For Try1 As Integer = 1 To 100
             Try
-                Using Probe As New TcpClient("127.0.0.1", 80)
+                Using Probe As New TcpClient("127.0.0.1", 80), Probe2 As New TcpClient("127.0.0.1", 7600)
                 End Using
                 Exit For
             Catch ex As SocketException
@@ -39,8 +39,8 @@ Public Class LicenceTests
         Return Form
     End Function
 
-    Private Shared Sub Click(ByVal Form As SignupForm, ByVal Handler As String)
-        GetType(SignupForm).GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, New Object() {Form, EventArgs.Empty})
+    Private Shared Sub Click(ByVal Form As Form, ByVal Handler As String)
+        Form.GetType().GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Form, New Object() {Form, EventArgs.Empty})
     End Sub
 
     <Test>
@@ -73,13 +73,55 @@ Public Class LicenceTests
     End Sub
 
     <Test>
-    Public Sub WithoutSysDatItIsExpiredAndSubscriptionPopupShows()
-        Dim Main As Form1 = StartTests.MainForm()
+    Public Sub TrialIsRefusedAndLeavesItExpired()
         File.Delete(SysDat)
+        Dim Form As SignupForm = Signup()
+        Form.Buy.Checked = False : Form.Trial.Checked = True
+        Click(Form, "Page4OK_Click")
+        Assert.IsTrue(File.Exists(SysDat))
+        Assert.IsTrue(WriteReadKey.AmIExpired())
+        GalveTro.My.MyProject.Forms.FirstRunForm.Close()
+        Form.Close()
+    End Sub
+
+    <Test>
+    Public Sub PastSysDatShowsExpiredOffersRenewalAndTurnsProtectionOff()
+        Dim Main As Form1 = StartTests.MainForm()
+        WriteReadKey.WriteKeyToFile(Now.AddDays(-5), "Perm", Now.AddDays(-40), KeySystem.GetMyID())
+        Dim Shown As String = Main.SubscriptTimeText.Text
         Main.SubscriptTimeText.Text = ""
         Main.KeyTimer_Tick(Main, EventArgs.Empty)
         Assert.AreEqual(Form1.LanguageConversionForImagePaths("System.String", "EXPIRED", ""), Main.SubscriptTimeText.Text)
+        Assert.AreEqual(Form1.LanguageConversionForImagePaths("System.String", "Enable Protection", ""), Main.Disable_Enable.Text)
         Assert.IsTrue(GalveTro.My.MyProject.Forms.Subscription.Visible)
         GalveTro.My.MyProject.Forms.Subscription.Close()
+        Main.SubscriptTimeText.Text = Shown
+    End Sub
+
+    <Test>
+    Public Sub NoSysDatLongTrialOrOtherMachineCountsAsExpired()
+        File.Delete(SysDat)
+        Assert.IsTrue(WriteReadKey.AmIExpired())
+        WriteReadKey.WriteKeyToFile(Now.AddDays(40), "Trial", Now, KeySystem.GetMyID())
+        Assert.IsTrue(WriteReadKey.AmIExpired())
+        WriteReadKey.WriteKeyToFile(Now.AddDays(10), "Perm", Now, "other-pc")
+        Assert.IsTrue(WriteReadKey.AmIExpired())
+    End Sub
+
+    <Test>
+    Public Sub FirstRunWizardScansAndSetsFirstRunZero()
+        Dim Main As Form1 = StartTests.MainForm()
+        Dim Ini As New WriteReadKey.IniFile(Path.Combine(Application.StartupPath, "Settings.ini"))
+        Ini.WriteString("IsFirstRun", "FirstRun", "1")
+        Dim Wizard As FirstRunForm = GalveTro.My.MyProject.Forms.FirstRunForm
+        Wizard.Show()
+        Wizard.YesDisplay.Checked = True
+        Click(Wizard, "AllowAppNotify_Click")
+        Assert.AreEqual("0", Ini.GetString("IsFirstRun", "FirstRun", "1"))
+        Assert.IsTrue(Form1.CheckForConnectivity)
+        Assert.IsTrue(GalveTro.My.MyProject.Forms.RebootPop.Visible Or Form1.ThreatsArray.Count > 0)
+        GalveTro.My.MyProject.Forms.RebootPop.Close()
+        Main.WindowState = FormWindowState.Normal
+        FirstRunForm.FirstRunBool = False
     End Sub
 End Class

@@ -100,7 +100,8 @@ Public Class KeySystem
         theResponse = CType(theRequest.GetResponse(), HttpWebResponse)
 
         Dim reader As StreamReader = New StreamReader(theResponse.GetResponseStream())
-        Return reader.ReadToEnd()
+        GetResponse = reader.ReadToEnd()
+        theResponse.Close()
 
     End Function
 
@@ -218,7 +219,7 @@ Public Class KeySystem
 
         Catch
 
-
+            Try
             Dim macManagmentClass As New ManagementClass("Win32_NetworkAdapterConfiguration")
             Dim macCollection As ManagementObjectCollection = macManagmentClass.GetInstances
 
@@ -228,7 +229,8 @@ Public Class KeySystem
                     Exit For
                 End If
             Next
-
+            Catch
+            End Try
         End Try
 
         Try
