@@ -76,12 +76,6 @@ Public Class IPCTests
         CheckService(Main)
         Assert.AreEqual("Lockdown", Form1.ModeIn)
         Assert.AreEqual(Form1.LanguageConversionForImagePaths("System.String", "SECURE", ""), Main.ProtectionText.Text)
-
-        Main.InstallModeMenu.CheckState = CheckState.Checked
-        Raise(Main, "InstallModeMenu_Click")
-        GalveTro.My.MyProject.Forms.ApprovalForm.Close()
-        CheckService(Main)
-        Assert.AreEqual("Install", Form1.ModeIn)
     End Sub
 
     <Test>
@@ -96,6 +90,8 @@ Public Class IPCTests
         Assert.IsFalse(Service1.BlackProcCollection.Contains(UCase(Hash)))
         Assert.IsTrue(Service1.LearnedProcCollection.Contains(UCase(Hash)))
         Assert.AreEqual(Form1.TheIPCName, Service1.TheIPCPipe)
+        Handler.SetText(Form1.TheIPCName & "|ModeChange=Install")
+        Assert.AreEqual("Install", Service1.CurrentMode)
 
         File.WriteAllLines(Service1.InstallDirIS & "bp_a.dat", {"aa11", "bb22"})
         Handler.SetText(Form1.TheIPCName & "|ReloadW")

@@ -13,16 +13,7 @@ Public Class LicenceTests
 
     <OneTimeSetUp>
     Public Sub StartPortal()
-        Portal = Process.Start(New ProcessStartInfo("mono", "servers/stub-servers.exe updates licence scangate") With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False})
-        For Try1 As Integer = 1 To 100
-            Try
-                Using Probe As New TcpClient("127.0.0.1", 80), Probe2 As New TcpClient("127.0.0.1", 7600)
-                End Using
-                Exit For
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        Portal = StartTests.StartServers("updates licence scangate", 80, 7600)
     End Sub
 
     <OneTimeTearDown>

@@ -20,16 +20,7 @@ Public Class ScanTests
         File.WriteAllText(Bad, "bad " & Folder)
         File.WriteAllText(Path.Combine(Folder, "clean.txt"), "clean " & Folder)
         File.WriteAllText(ListFile, MD5_ver2.MD5File2(Bad) & " 6" & vbLf)
-        Gateway = Process.Start(New ProcessStartInfo("mono", "servers/stub-servers.exe scangate") With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False})
-        For Try1 As Integer = 1 To 100
-            Try
-                Using Probe As New TcpClient("127.0.0.1", 7600)
-                End Using
-                Exit For
-            Catch ex As SocketException
-                Threading.Thread.Sleep(100)
-            End Try
-        Next
+        Gateway = StartTests.StartServers("scangate", 7600)
     End Sub
 
     <OneTimeTearDown>

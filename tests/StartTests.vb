@@ -18,6 +18,25 @@ Public Class StartTests
         Return Main
     End Function
 
+    ''' <summary>
+    ''' Starts the server stand-ins named in Servers and waits until each of Ports answers.
+    ''' </summary>
+    Public Shared Function StartServers(ByVal Servers As String, ByVal ParamArray Ports() As Integer) As Process
+        Dim Started As Process = Process.Start(New ProcessStartInfo("mono", "servers/stub-servers.exe " & Servers) With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False})
+        For Each Port As Integer In Ports
+            For Try1 As Integer = 1 To 100
+                Try
+                    Using Probe As New Net.Sockets.TcpClient("127.0.0.1", Port)
+                    End Using
+                    Exit For
+                Catch ex As Net.Sockets.SocketException
+                    Threading.Thread.Sleep(100)
+                End Try
+            Next
+        Next
+        Return Started
+    End Function
+
     <Test>
     Public Sub StartSetsInstallFolderAndBuildsSettingsGrid()
         Dim Main As Form1 = MainForm()

@@ -43,17 +43,8 @@ Public Class UpdatesTests
         File.WriteAllText(Path.Combine(Served, "files.dat"), "Notes.txt" & vbCrLf)
         File.WriteAllText(Path.Combine(Served, "notes.txt"), "new")
         File.WriteAllText(Path.Combine(Folder, "Notes.txt"), "old")
-        Dim Server As Process = Process.Start(New ProcessStartInfo("mono", "servers/stub-servers.exe updates") With {.WorkingDirectory = Application.StartupPath, .UseShellExecute = False})
+        Dim Server As Process = StartTests.StartServers("updates", 7000)
         Try
-            For Try1 As Integer = 1 To 100
-                Try
-                    Using Probe As New TcpClient("127.0.0.1", 7000)
-                    End Using
-                    Exit For
-                Catch ex As SocketException
-                    Threading.Thread.Sleep(100)
-                End Try
-            Next
             GetUpdates(Main)
             Assert.AreEqual("new", File.ReadAllText(Path.Combine(Folder, "Notes.txt")))
             Assert.AreEqual("old", File.ReadAllText(Path.Combine(Folder, "Notes.txt_1")))
