@@ -4,18 +4,10 @@
 ' is this machine's date.
 Imports System.Net
 Imports System.Text
-Imports System.Threading
 
 Module LicencePortal
     Sub Start()
-        Dim Http As New HttpListener
-        Http.Prefixes.Add("http://ops.licensing-portal.example:80/portal/phpscripts/")
-        Http.Start()
-        Call New Thread(Sub()
-                            Do
-                                ThreadPool.QueueUserWorkItem(AddressOf Answer, Http.GetContext())
-                            Loop
-                        End Sub).Start()
+        Servers.Listen(AddressOf Answer, "http://ops.licensing-portal.example:80/portal/phpscripts/")
     End Sub
 
     Private Sub Answer(ByVal State As Object)

@@ -31,14 +31,7 @@ Module ScanGateway
                         End Sub).Start()
         For Each Port As Integer In {7601, 81}
             Try
-                Dim Http As New HttpListener
-                Http.Prefixes.Add("http://*:" & Port & "/")
-                Http.Start()
-                Call New Thread(Sub()
-                                    Do
-                                        ThreadPool.QueueUserWorkItem(AddressOf Transfer, Http.GetContext())
-                                    Loop
-                                End Sub).Start()
+                Servers.Listen(AddressOf Transfer, "http://*:" & Port & "/")
             Catch ex As Exception
                 Console.Error.WriteLine("scan gateway: port " & Port & ": " & ex.Message)
             End Try

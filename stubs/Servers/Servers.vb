@@ -13,4 +13,16 @@ Module Servers
         Next
         Thread.Sleep(Timeout.Infinite)
     End Sub
+
+    ' Starts an HTTP listener on Prefixes; Handler answers each request on a pool thread.
+    Sub Listen(ByVal Handler As WaitCallback, ByVal ParamArray Prefixes() As String)
+        Dim Http As New Net.HttpListener
+        For Each Prefix As String In Prefixes : Http.Prefixes.Add(Prefix) : Next
+        Http.Start()
+        Call New Thread(Sub()
+                            Do
+                                ThreadPool.QueueUserWorkItem(Handler, Http.GetContext())
+                            Loop
+                        End Sub).Start()
+    End Sub
 End Module

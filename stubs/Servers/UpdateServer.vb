@@ -4,22 +4,13 @@
 ' file name per line, as it lands in the install folder) and each file named there.
 Imports System.IO
 Imports System.Net
-Imports System.Threading
 
 Module UpdateServer
     Private ReadOnly Folder As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "updates")
 
     Sub Start()
         Directory.CreateDirectory(Folder)
-        Dim Http As New HttpListener
-        Http.Prefixes.Add("http://*:7000/")
-        Http.Prefixes.Add("http://www.vendor-site.example:80/")
-        Http.Start()
-        Call New Thread(Sub()
-                            Do
-                                ThreadPool.QueueUserWorkItem(AddressOf Serve, Http.GetContext())
-                            Loop
-                        End Sub).Start()
+        Servers.Listen(AddressOf Serve, "http://*:7000/", "http://www.vendor-site.example:80/")
     End Sub
 
     Private Sub Serve(ByVal State As Object)
