@@ -11,5 +11,6 @@ if [ -z "$DISPLAY" ]; then
 fi
 trayer --edge bottom --align right --widthtype pixel --width 100 --height 24 --transparent false &
 sleep 1
+export Temp="${TMPDIR:-/tmp}"   # as Windows sets it: the quick scan looks there
 [ "$(id -u)" != 0 ] && export MONO_REGISTRY_PATH="$HOME/.mono/machine-registry"
 cd bin && MONO_IOMAP=all exec mono melledor.exe "$@"

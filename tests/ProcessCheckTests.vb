@@ -66,6 +66,24 @@ Public Class ProcessCheckTests
     <Test>
     Public Sub InstallModeAllowsAndReportsTheInstalledProgram()
         Assert.AreEqual("allowed", Launch("Install"))
+        ' The program judges it as right after a start: no scan has filled the gateway list.
+        Dim Main As Form1 = StartTests.MainForm()
+        Dim Gateway As Process = StartTests.StartServers("scangate", 7600)
+        Form1.ScanGateways.Clear()
+        Form1.InstallDirIS = Folder
+        Try
+            Dim Judge As ApprovalForm = GalveTro.My.MyProject.Forms.ApprovalForm
+            GetType(ApprovalForm).GetMethod("AddItems_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Judge, {Judge, EventArgs.Empty})
+            Judge.ParentDied.Enabled = False
+            Dim Last As Integer = Main.WhitelistGrid.Rows.Count - 1
+            Assert.AreEqual(MD5_ver2.MD5File2(Program), Main.WhitelistGrid(Last, 2))
+            Assert.AreEqual("Allow", Main.WhitelistGrid(Last, 4))
+            Assert.Contains(MD5_ver2.MD5File2(Program), File.ReadAllLines(Folder & "bp_a.dat"))
+        Finally
+            Gateway.Kill()
+            Form1.InstallDirIS = Application.StartupPath & "\"
+            Main.LoadWhitelistGrid()
+        End Try
     End Sub
 
     <Test>

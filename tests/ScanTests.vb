@@ -56,6 +56,22 @@ Public Class ScanTests
         File.Delete(Form1.InstallDirIS & "Quar.dat")
         File.Delete(Form1.InstallDirIS & "Detected.dat")
     End Sub
+
+    <Test>
+    Public Sub SpanishScanWithAnUnknownFileEndsComplete()
+        Dim Main As Form1 = StartTests.MainForm()
+        Form1.ScanTheseFolders = Path.Combine(Folder, "unknown")
+        Directory.CreateDirectory(Form1.ScanTheseFolders)
+        File.WriteAllText(Path.Combine(Form1.ScanTheseFolders, "new.exe"), Guid.NewGuid.ToString)
+        Form1.Language = "es-ES"
+        Try
+            Main.FolderScanOnDemand()
+            Assert.AreEqual(Form1.LanguageConversionForImagePaths("System.String", "Scan Complete", ""), Main.TheStatus.Text)
+            Assert.AreEqual(0, Main.ThreatCount, "an unknown file is no threat")
+        Finally
+            Form1.Language = ""
+        End Try
+    End Sub
 End Class
 
 ''' <summary>

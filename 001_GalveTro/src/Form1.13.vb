@@ -79,7 +79,7 @@ Partial Public Class Form1
                         ' happen under one lock. Keys are upper-cased so lookups must upper-case
                         ' too.
                         If LockClass.TheCacheResults.Contains(UCase(strArray(0))) = False Then
-                            LockClass.TheCacheResults.Add(UCase(strArray(0)), strArray(1))
+                            LockClass.TheCacheResults.Add(UCase(strArray(0)), LanguageConversionForImagePaths("System.String", "Unknown", ""))
                         End If
                     End SyncLock
                 End If

@@ -37,7 +37,7 @@ Public Shared ExecutableFiles As New Hashtable
 Public Shared ScanIsRunning As Boolean = False
 Public Shared ThreatsArray As New System.Collections.SortedList
 Public Shared ThreatResult As String = ""
-Public Shared ScanGateways As New Microsoft.VisualBasic.Collection
+Public Shared ScanGateways As Microsoft.VisualBasic.Collection = WhitelistScanFile.ScanGateways
 Public Shared ScanUsing As Microsoft.VisualBasic.Collection = WhitelistScanFile.ScanUsing
 Public Shared TheModules As New Microsoft.VisualBasic.Collection
 Public Shared PasswordVerified As Boolean = False
