@@ -43,8 +43,11 @@ Public Class ProcessCheckTests
 
     <Test>
     Public Sub LockdownDeniesAnUnknownProgramAndCountsIt()
+        ' The service counts after it answers; the next launch waits until it has.
+        Launch("Stopped")
         Dim Blocked As Long = Service1.BlockedProcsNum
         Assert.AreEqual("denied", Launch("Lockdown"))
+        Launch("Stopped")
         Assert.AreEqual(Blocked + 1, Service1.BlockedProcsNum)
     End Sub
 
@@ -71,16 +74,16 @@ Public Class ProcessCheckTests
         Dim Gateway As Process = StartTests.StartServers("scangate", 7600)
         Form1.ScanGateways.Clear()
         Form1.InstallDirIS = Folder
+        Dim Judge As ApprovalForm = GalveTro.My.MyProject.Forms.ApprovalForm
         Try
-            Dim Judge As ApprovalForm = GalveTro.My.MyProject.Forms.ApprovalForm
             GetType(ApprovalForm).GetMethod("AddItems_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Judge, {Judge, EventArgs.Empty})
-            Judge.ParentDied.Enabled = False
             Dim Last As Integer = Main.WhitelistGrid.Rows.Count - 1
             Assert.AreEqual(MD5_ver2.MD5File2(Program), Main.WhitelistGrid(Last, 2))
             Assert.AreEqual("Allow", Main.WhitelistGrid(Last, 4))
             Assert.Contains(MD5_ver2.MD5File2(Program), File.ReadAllLines(Folder & "bp_a.dat"))
         Finally
             Gateway.Kill()
+            Judge.Dispose()
             Form1.InstallDirIS = Application.StartupPath & "\"
             Main.LoadWhitelistGrid()
         End Try

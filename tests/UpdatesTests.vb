@@ -31,8 +31,9 @@ Public Class UpdatesTests
         Directory.Delete(Folder, True)
     End Sub
 
+    ''' <summary>As MainUpdateButton_Click does: the update runs on its own thread while this one waits.</summary>
     Private Shared Sub GetUpdates(ByVal Main As Form1)
-        GetType(Form1).GetMethod("GetUpdatesThread", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, Nothing)
+        GetType(Form1).GetMethod("RunUpdateCheck", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, Nothing)
     End Sub
 
     <Test>
@@ -44,8 +45,11 @@ Public Class UpdatesTests
         File.WriteAllText(Path.Combine(Served, "notes.txt"), "new")
         File.WriteAllText(Path.Combine(Folder, "Notes.txt"), "old")
         Dim Server As Process = StartTests.StartServers("updates", 7000)
+        Dim DisposedOn As Threading.Thread = Nothing
+        AddHandler Main.NotifierMain.Disposed, Sub() DisposedOn = Threading.Thread.CurrentThread
         Try
             GetUpdates(Main)
+            Assert.AreSame(Threading.Thread.CurrentThread, DisposedOn, "the tray icon is disposed on the UI thread")
             Assert.AreEqual("new", File.ReadAllText(Path.Combine(Folder, "Notes.txt")))
             Assert.AreEqual("old", File.ReadAllText(Path.Combine(Folder, "Notes.txt_1")))
             Assert.IsFalse(Main.UpdateStatus.Visible)

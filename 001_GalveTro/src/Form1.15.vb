@@ -351,13 +351,17 @@ Partial Public Class Form1
                     Catch : End Try
                     StopUpdate()
 
+                    ' The tray icons are disposed and the window closed on the UI thread, not on
+                    ' this one: under Mono disposing them here hangs both threads.
+                    Invoke(New MethodInvoker(Sub()
                     NotifierMain.Dispose()
                     NotifierEnabled.Dispose()
                     NotifierDisabled.Dispose()
 
-                    Shell(InstallDirIS & "melledor.exe", AppWinStyle.MinimizedFocus)
+                    Shell(Path.GetFullPath(InstallDirIS & "melledor.exe"), AppWinStyle.MinimizedFocus)
                     Me.Close()
                     End
+                                             End Sub))
                 Else
                     Exit Try
                 End If
