@@ -246,6 +246,13 @@ Namespace C1.Win.C1FlexGrid
             End Set
         End Property
 
+        ' On Windows a drag that enters a control gets its DragOver at once, and the program sets
+        ' the drop effect there; Mono takes an XDND drop only if the effect was set on entry.
+        Protected Overrides Sub OnDragEnter(ByVal drgevent As DragEventArgs)
+            MyBase.OnDragEnter(drgevent)
+            OnDragOver(drgevent)
+        End Sub
+
         Public Property Redraw As Boolean
             Get
                 Return mRedraw

@@ -106,9 +106,10 @@ Public Class WhitelistTests
     Public Sub DropOfFileFolderAndShortcutAddsRulesAndServiceReloads()
         Dim Tool As String = MakeFile("tool.exe"), InFolder As String = MakeFile("app/bin/a.dll"), Target As String = MakeFile("linked/b.exe")
         MakeShortcut(Path.Combine(Work, "b.lnk"), Target)
-        Dim Over As DragEventArgs = Files(Tool)
-        Raise("WhitelistGrid_DragOver", Over)
-        Assert.AreEqual(DragDropEffects.Move, Over.Effect)
+        ' The drag enters the grid as Mono raises it: the drop is taken only if the effect is set then.
+        Dim Enter As DragEventArgs = Files(Tool)
+        GetType(Control).GetMethod("OnDragEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.WhitelistGrid, {Enter})
+        Assert.AreEqual(DragDropEffects.Move, Enter.Effect)
 
         Raise("WhitelistGrid_DragDrop", Files(Tool, Path.Combine(Work, "app"), Path.Combine(Work, "b.lnk")))
         Dim WlDat As New C1FlexGrid
