@@ -77,10 +77,10 @@ Public Class ProcessCheckTests
         Dim Judge As ApprovalForm = GalveTro.My.MyProject.Forms.ApprovalForm
         Try
             GetType(ApprovalForm).GetMethod("AddItems_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Judge, {Judge, EventArgs.Empty})
-            Dim Last As Integer = Main.WhitelistGrid.Rows.Count - 1
-            Assert.AreEqual(MD5_ver2.MD5File2(Program), Main.WhitelistGrid(Last, 2))
+            Dim Last As Integer = Main.WhitelistGrid.Rows.Count - 1, Hash As String = MD5_ver2.MD5File2(Program)
+            Assert.AreEqual(Hash, Main.WhitelistGrid(Last, 2))
             Assert.AreEqual("Allow", Main.WhitelistGrid(Last, 4))
-            Assert.Contains(MD5_ver2.MD5File2(Program), File.ReadAllLines(Folder & "bp_a.dat"))
+            Assert.Contains(Hash, File.ReadAllLines(Folder & "bp_a.dat"))
         Finally
             Gateway.Kill()
             Judge.Dispose()
