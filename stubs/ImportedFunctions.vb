@@ -90,7 +90,10 @@ Public Module ImportedFunctions
     Public Function PostLaunchRequest(ByVal parent As String, ByVal target As String, ByVal commandLine As String, ByVal timeout As Integer) As String
         Dim id As String = Guid.NewGuid().ToString("N")
         Dim allow As String = "Allow" & id, deny As String = "Deny" & id
-        File.WriteAllText(Path.Combine(QueueFolder("CheckRequest"), id & ".req"), String.Join("!*!", parent, target, allow, deny, commandLine, "", "1", "0"))
+        ' Written under another name first, so that the queue never reads a request half written.
+        Dim request As String = Path.Combine(QueueFolder("CheckRequest"), id)
+        File.WriteAllText(request, String.Join("!*!", parent, target, allow, deny, commandLine, "", "1", "0"))
+        File.Move(request, request & ".req")
         Dim until As Date = Now.AddMilliseconds(timeout)
         While Now < until
             For Each answer As String In {allow, deny}

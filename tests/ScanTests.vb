@@ -1,6 +1,7 @@
 Imports System.IO
 Imports System.Net.Sockets
 Imports System.Reflection
+Imports System.Threading.Tasks
 
 ''' <summary>
 ''' Scans against the scan gateway stand-in: a folder scan finds the file on its bad list, and
@@ -55,6 +56,25 @@ Public Class ScanTests
         Assert.IsTrue(File.Exists(Bad))
         File.Delete(Form1.InstallDirIS & "Quar.dat")
         File.Delete(Form1.InstallDirIS & "Detected.dat")
+    End Sub
+
+    <Test>
+    Public Sub EachUploadToOneGatewayFinishesHoweverOften()
+        Dim Url As String = "http://gw1.example:7601/newuppoint.aspx"
+        Dim File As String = Path.Combine(Folder, "clean.txt")
+        Dim Main As Form1 = StartTests.MainForm()
+        Form1.StopScan = False ' as while a scan runs; a stopped scan sends nothing
+        Dim Uploads As New Dictionary(Of String, Func(Of String)) From {
+            {"scan", Function() Form1.UploadFileEx(File, Url, "file", "up1.txt", False)},
+            {"install lookup", Function() ApprovalForm.UploadFileEx(File, Url, "file", "up2.txt")},
+            {"file lookup", Function() WhitelistScanFile.UploadFileExProgress(File, Url, "file", "up3.txt", False)},
+            {"progress", Function() Main.UploadFileExProgress(File, Url, "file", "up4.txt", False)}}
+        For Each Upload In Uploads
+            For Attempt As Integer = 1 To 3
+                Dim Sending As Task(Of String) = Task.Run(Upload.Value)
+                Assert.IsTrue(Sending.Wait(10000) AndAlso CBool(Sending.Result), Upload.Key & " upload " & Attempt)
+            Next
+        Next
     End Sub
 
     <Test>

@@ -743,6 +743,7 @@ Public Class ApprovalForm
             Dim responseStreamReader As StreamReader = New StreamReader(responseStream)
 
             fileStream.Close()
+            webResponseObject.Close()
             Return True
         Catch
         End Try

@@ -291,6 +291,7 @@ BuzOff:
             Dim sr As StreamReader = New StreamReader(s)
 
             fileStream.Close()
+            responder.Close()
 
             Return True
         Catch

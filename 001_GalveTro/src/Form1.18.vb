@@ -95,6 +95,7 @@ Partial Public Class Form1
             Dim respStream As System.IO.Stream = webResponse.GetResponseStream
             Dim respReader As System.IO.StreamReader = New System.IO.StreamReader(respStream)
             FileBeingSend.Close()
+            webResponse.Close()
             ThePBValue = ThePBMax
 
             Return True

@@ -558,6 +558,7 @@ EndFunction:
             Dim responseReader As StreamReader = New StreamReader(responseStream)
 
             fs.Close()
+            httpWebResponse.Close()
             Return True
         Catch
             Return False

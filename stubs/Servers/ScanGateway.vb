@@ -49,7 +49,7 @@ Module ScanGateway
     Private Sub Answer(ByVal State As Object)
         Using Client As TcpClient = CType(State, TcpClient), Stream As NetworkStream = Client.GetStream()
             Try
-                Dim Request As String = New StreamReader(Stream).ReadLine()
+                Dim Request As String = If(New StreamReader(Stream).ReadLine(), "")
                 Dim Reply As String = Nothing
                 Dim Value As String = Mid(Request, InStr(Request, "=") + 1)
                 If Request = "Alive" Then
