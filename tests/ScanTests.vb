@@ -21,7 +21,7 @@ Public Class ScanTests
         File.WriteAllText(Bad, "bad " & Folder)
         File.WriteAllText(Path.Combine(Folder, "clean.txt"), "clean " & Folder)
         File.WriteAllText(ListFile, MD5_ver2.MD5File2(Bad) & " 6" & vbLf)
-        Gateway = StartTests.StartServers("scangate", 7600)
+        Gateway = StartTests.StartServers("scangate", 7600, 7601)
     End Sub
 
     <OneTimeTearDown>
