@@ -5,7 +5,8 @@ Imports System.Threading.Tasks
 
 ''' <summary>
 ''' Scans against the scan gateway stand-in: a folder scan finds the file on its bad list, and
-''' clean-up quarantines it where the history's restore finds it.
+''' clean-up quarantines it where the history's restore finds it; every upload to one gateway
+''' finishes, however often (each closes its response, or the connections run out).
 ''' </summary>
 <TestFixture>
 Public Class ScanTests
