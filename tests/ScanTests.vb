@@ -69,7 +69,7 @@ Public Class ScanTests
             {"scan", Function() Form1.UploadFileEx(File, Url, "file", "up1.txt", False)},
             {"install lookup", Function() ApprovalForm.UploadFileEx(File, Url, "file", "up2.txt")},
             {"file lookup", Function() WhitelistScanFile.UploadFileExProgress(File, Url, "file", "up3.txt", False)},
-            {"progress", Function() Main.UploadFileExProgress(File, Url, "file", "up4.txt", False)}}
+            {"single file check", Function() Main.UploadFileExProgress(File, Url, "file", "up4.txt", False)}}
         For Each Upload In Uploads
             For Attempt As Integer = 1 To 3
                 Dim Sending As Task(Of String) = Task.Run(Upload.Value)
