@@ -253,6 +253,13 @@ Namespace C1.Win.C1FlexGrid
             OnDragOver(drgevent)
         End Sub
 
+        ' Windows lets the program pick any effect the source allows; an X11 drag offers one action
+        ' (mostly Copy) and Mono refuses any other, so an effect the program takes becomes that one.
+        Protected Overrides Sub OnDragOver(ByVal drgevent As DragEventArgs)
+            MyBase.OnDragOver(drgevent)
+            If drgevent.Effect <> DragDropEffects.None AndAlso (drgevent.Effect And drgevent.AllowedEffect) = 0 Then drgevent.Effect = drgevent.AllowedEffect
+        End Sub
+
         Public Property Redraw As Boolean
             Get
                 Return mRedraw

@@ -49,14 +49,21 @@ Public Class StartTests
 
     <Test>
     Public Sub WhitelistRowIsSavedToWlDatAndLoadsBack()
-        MainForm()
-        Dim Hash As String = Guid.NewGuid.ToString("N").ToUpper
-        AddToWhitelistGrid.WriteToWhitelistGrid("tool.exe", "C:\Tools\tool.exe", Hash, True, "Allow")
-        Dim Loaded As New C1FlexGrid
-        Loaded.LoadGrid(Form1.InstallDirIS & "wl.dat", FileFormatEnum.Binary, FileFlags.None)
-        Dim Last As Integer = Loaded.Rows.Count - 1
-        Assert.AreEqual("tool.exe", Loaded(Last, 0))
-        Assert.AreEqual(Hash, Loaded(Last, 2))
-        Assert.AreEqual("Allow", Loaded(Last, 4))
+        Dim Main As Form1 = MainForm()
+        ' The install folder's own rules come back afterwards.
+        Dim WlDat As String = Form1.InstallDirIS & "wl.dat", Saved() As Byte = If(File.Exists(WlDat), File.ReadAllBytes(WlDat), Nothing)
+        Try
+            Dim Hash As String = Guid.NewGuid.ToString("N").ToUpper
+            AddToWhitelistGrid.WriteToWhitelistGrid("tool.exe", "C:\Tools\tool.exe", Hash, True, "Allow")
+            Dim Loaded As New C1FlexGrid
+            Loaded.LoadGrid(WlDat, FileFormatEnum.Binary, FileFlags.None)
+            Dim Last As Integer = Loaded.Rows.Count - 1
+            Assert.AreEqual("tool.exe", Loaded(Last, 0))
+            Assert.AreEqual(Hash, Loaded(Last, 2))
+            Assert.AreEqual("Allow", Loaded(Last, 4))
+        Finally
+            If Saved Is Nothing Then File.Delete(WlDat) Else File.WriteAllBytes(WlDat, Saved)
+            Main.LoadWhitelistGrid()
+        End Try
     End Sub
 End Class

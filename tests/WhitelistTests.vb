@@ -106,10 +106,11 @@ Public Class WhitelistTests
     Public Sub DropOfFileFolderAndShortcutAddsRulesAndServiceReloads()
         Dim Tool As String = MakeFile("tool.exe"), InFolder As String = MakeFile("app/bin/a.dll"), Target As String = MakeFile("linked/b.exe")
         MakeShortcut(Path.Combine(Work, "b.lnk"), Target)
-        ' The drag enters the grid as Mono raises it: the drop is taken only if the effect is set then.
-        Dim Enter As DragEventArgs = Files(Tool)
+        ' The drag enters the grid as Mono raises it for an X11 program, which offers one action
+        ' (Copy): the drop is taken only if an allowed effect is set then.
+        Dim Enter As New DragEventArgs(New DataObject(DataFormats.FileDrop, {Tool}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.None)
         GetType(Control).GetMethod("OnDragEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.WhitelistGrid, {Enter})
-        Assert.AreEqual(DragDropEffects.Move, Enter.Effect)
+        Assert.AreEqual(DragDropEffects.Copy, Enter.Effect)
 
         Raise("WhitelistGrid_DragDrop", Files(Tool, Path.Combine(Work, "app"), Path.Combine(Work, "b.lnk")))
         Dim WlDat As New C1FlexGrid
