@@ -59,6 +59,9 @@ Public Class UpdatesTests
             GetUpdates(Main)
             Assert.AreEqual(Form1.LanguageConversionForImagePaths("System.String", "No updates available", ""), Main.CheckingCaption.Text)
             Assert.AreEqual("new", File.ReadAllText(Path.Combine(Folder, "Notes.txt")))
+            For Each Shown As Form In Application.OpenForms
+                Assert.IsFalse(Shown.InvokeRequired, "the ""MelleDor Updated"" balloon is shown on the UI thread, whose loop closes it")
+            Next
         Finally
             Server.Kill()
             Server.WaitForExit()

@@ -95,7 +95,8 @@ Partial Public Class Form1
                 NotifierMain.BalloonTipIcon = ToolTipIcon.Info
                 NotifierMain.BalloonTipTitle = "MelleDor " & Application.ProductVersion
                 NotifierMain.BalloonTipText = LanguageConversionForImagePaths("System.String", "MelleDor Updated", "")
-                NotifierMain.ShowBalloonTip(1000)
+                ' The update thread shows its balloons on the UI thread: under Mono one shown from a thread with no message loop never closes.
+                Invoke(New MethodInvoker(Sub() NotifierMain.ShowBalloonTip(1000)))
 
                 Try
                     Kill(SingleFileFound)
@@ -199,7 +200,7 @@ Partial Public Class Form1
                     NotifierMain.BalloonTipIcon = ToolTipIcon.Info
                     NotifierMain.BalloonTipTitle = "MelleDor Security"
                     NotifierMain.BalloonTipText = LanguageConversionForImagePaths("System.String", "Downloading Updates...", "")
-                    NotifierMain.ShowBalloonTip(1000)
+                    Invoke(New MethodInvoker(Sub() NotifierMain.ShowBalloonTip(1000)))
                 End If
 
                 Try
@@ -373,7 +374,7 @@ Partial Public Class Form1
                     NotifierMain.BalloonTipIcon = ToolTipIcon.Info
                     NotifierMain.BalloonTipTitle = "MelleDor " & Application.ProductVersion
                     NotifierMain.BalloonTipText = LanguageConversionForImagePaths("System.String", "MelleDor is up to date", "")
-                    NotifierMain.ShowBalloonTip(1000)
+                    Invoke(New MethodInvoker(Sub() NotifierMain.ShowBalloonTip(1000)))
                 End If
 
             End If
