@@ -6,5 +6,5 @@
 cd "$(dirname "$0")/bin"
 cp /usr/lib/mono/4.5/mono-service.exe .
 rm -f /tmp/bp.lock
-if [ -z "$DISPLAY" ]; then XVFB="xvfb-run -a"; fi
+if [ -z "$DISPLAY" ]; then XVFB="xvfb-run -a -n 100"; fi   # from :100 up: start.sh takes :99
 MONO_IOMAP=all exec $XVFB mono mono-service.exe -l:/tmp/bp.lock bp.exe
