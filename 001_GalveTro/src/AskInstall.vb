@@ -25,11 +25,16 @@ Public Class AskInstall
     End Sub
 
     ''' <summary>
-    ''' This runs on a thread-pool thread and copies Form1's shared progress values into the bar.
+    ''' This is called on a thread-pool thread, passes itself to the UI thread, and there copies
+    ''' Form1's shared progress values into the bar.
     ''' </summary>
     Private Sub OnTimedEvent(ByVal state As Object)
         On Error Resume Next
-        Control.CheckForIllegalCrossThreadCalls = False
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New Action(Of Object)(AddressOf OnTimedEvent), state)
+            Exit Sub
+        End If
+        If Not Me.IsHandleCreated Then Exit Sub
         UploadProgress.MaxValue = Form1.ThePBMax
         UploadProgress.Value = Form1.ThePBValue
     End Sub
@@ -231,7 +236,7 @@ Public Class AskInstall
     ''' </summary>
     Private Sub NoInstall_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NoInstall.Click
         On Error Resume Next
-        AddToWhitelistGrid.WriteToWhitelistGrid(Path.GetFileName(MiddleMan.AskLastInstallerPath), MiddleMan.AskLastInstallerPath, MiddleMan.AskInstallerMD5, True, Form1.LanguageConversionForImagePaths("System.String", "Deny", ""))
+        AddToWhitelistGrid.WriteToWhitelistGrid(Path.GetFileName(Replace(MiddleMan.AskLastInstallerPath, Chr(34), Nothing)), MiddleMan.AskLastInstallerPath, MiddleMan.AskInstallerMD5, True, Form1.LanguageConversionForImagePaths("System.String", "Deny", ""))
         MiddleMan.AskInstallVar = False
         Form1.MiddleManSend.SetText(Form1.TheIPCName & "|BlacklistItem=" & MiddleMan.AskInstallerMD5)
         Me.Close()
