@@ -16,9 +16,18 @@ Public Class BlockedItemForm
 
     Private Sub OnTimedEvent(ByVal state As Object)
         On Error Resume Next
-        Control.CheckForIllegalCrossThreadCalls = False
+        Me.BeginInvoke(New MethodInvoker(AddressOf UpdateProgressFromTimer))
+    End Sub
+
+    Private Sub UpdateProgressFromTimer()
+        On Error Resume Next
         Me.UploadProgress.MaxValue = Form1.ThePBMax
         Me.UploadProgress.Value = Form1.ThePBValue
+    End Sub
+
+    Private Sub BlockedItemForm_Disposed(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Disposed
+        On Error Resume Next
+        If oTimer IsNot Nothing Then oTimer.Dispose()
     End Sub
     Dim oTimer As Threading.Timer
 
@@ -307,7 +316,12 @@ Public Class BlockedItemForm
                 CommLinLess = Me.LocationHolder.Text
                 CommLinLess = Strings.LTrim(Strings.RTrim(CommLinLess))
                 CommLinLess = Strings.Replace(CommLinLess, Chr(34), Nothing)
-                CommLinLess = CommLinLess
+                Dim CmdArgs As String = Strings.Trim(Me.CommandLineHolder.Text)
+                If CmdArgs.StartsWith("""") Then CmdArgs = Strings.Mid(CmdArgs, 2)
+                If CmdArgs.StartsWith(CommLinLess, StringComparison.OrdinalIgnoreCase) Then CmdArgs = Strings.Trim(Strings.Mid(CmdArgs, Len(CommLinLess) + 1)) Else CmdArgs = ""
+                If CmdArgs.StartsWith("""") Then CmdArgs = Strings.Trim(Strings.Mid(CmdArgs, 2))
+                CommLinLess = Chr(34) & CommLinLess & Chr(34)
+                If CmdArgs <> "" Then CommLinLess = CommLinLess & " " & CmdArgs
                 Shell(CommLinLess, AppWinStyle.NormalFocus)
             End If
         End If
@@ -319,6 +333,8 @@ Public Class BlockedItemForm
         Try
             Form1.MiddleManSend.SetText(Form1.TheIPCName & "|" & "BlacklistItem" & "=" & MD5_ver2.MD5File2(Strings.LTrim(Me.LocationHolder.Text)) & "|" & Path.GetFileName(Me.LocationHolder.Text))
         Catch
+            Me.Show()
+            Exit Sub
         End Try
 
         Dim processList() As System.Diagnostics.Process
