@@ -44,6 +44,7 @@ Partial Public Class Form1
             FilesFound = Directory.GetFiles(startDirectory, "*.*")
 
             For Each File In FilesFound
+                Try
 
                 FileExt = LCase(Path.GetExtension(File))
 
@@ -158,6 +159,8 @@ Partial Public Class Form1
                     End If
                 End If
 
+                Catch exFile As Exception
+                End Try
 
 SkipThisFile:
             Next
@@ -167,6 +170,7 @@ SkipThisFile:
         Try
             ' This is a separate Try, so a folder whose files cannot be listed still has its
             ' subfolders walked. A folder that cannot be read at all adds nothing.
+            If recursiveSearch = False Then Exit Sub
             DirectoriesFound = Directory.GetDirectories(startDirectory)
 
             ' For Each takes the array once at loop start, so the recursive call overwriting
@@ -347,7 +351,8 @@ SkipThisFile:
                 myWriter.WriteLine("CheckList=" & MyRandomNumber & ".dat")
                 myWriter.Flush()
             Catch ex7 As Exception
-
+                myClient.Close()
+                Return Nothing
             End Try
 
 
@@ -369,6 +374,7 @@ SkipThisFile:
                 End If
 
                 If StopScan = True Then
+                    myClient.Close()
                     Return Nothing
                 End If
                 Thread.Sleep(5)
