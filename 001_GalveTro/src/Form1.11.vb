@@ -205,6 +205,8 @@ Partial Public Class Form1
         Catch ex As Exception
             DownloadChunks = False
             objFS.Close()
+            If objStreamResponse IsNot Nothing Then objStreamResponse.Close()
+            If objHttpWRS IsNot Nothing Then objHttpWRS.Close()
         End Try
 
 
@@ -242,6 +244,8 @@ Partial Public Class Form1
         Catch ex As Exception
             DownloadChunksNoPbar = False
             objFS.Close()
+            If objStreamResponse IsNot Nothing Then objStreamResponse.Close()
+            If objHttpWRS IsNot Nothing Then objHttpWRS.Close()
         End Try
 
 
