@@ -75,7 +75,7 @@ Partial Public Class Form1
                         Do While PauseScan = True
                             Application.DoEvents()
                             Thread.Sleep(5)
-                            TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+                            ShowScanningPaused()
                         Loop
 
                         ' This blocks until MD5Worker releases a slot, which limits how many hash
@@ -499,7 +499,7 @@ CheapSkateSkip:
             Do While PauseScan = True
                 Application.DoEvents()
                 System.Threading.Thread.Sleep(5)
-                TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+                ShowScanningPaused()
             Loop
 
             System.Threading.Interlocked.Increment(SpawnedThreads)
@@ -534,7 +534,7 @@ CheapSkateSkip:
             Do While PauseScan = True
                 Application.DoEvents()
                 System.Threading.Thread.Sleep(5)
-                TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+                ShowScanningPaused()
             Loop
 
         End While

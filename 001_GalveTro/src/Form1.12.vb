@@ -27,7 +27,7 @@ Partial Public Class Form1
         Dim TheCacheResults As Object
         Dim SW1, SW2 As Object
 
-        If TheFileOriginal = InstalledPath & "\MELLEDOR.EXE" Then
+        If UCase(TheFileOriginal) = InstalledPath & "\MELLEDOR.EXE" Then
             GoTo BuzOff
         End If
 
@@ -80,15 +80,18 @@ Partial Public Class Form1
                 SW1.Flush()
             Catch e As Exception
                 Try
+                    ClientSocket.Close()
                     ClientSocket = New TcpClient
                     If Not ClientSocket.Connected Then ClientSocket.Connect(RandomServer, CType("7600", Integer))
                     SW1 = New System.IO.StreamWriter(ClientSocket.GetStream())
                     SW1.WriteLine("SingleFileScan=" & TheBuildEntry)
                     SW1.Flush()
                 Catch
+                    GoTo BuzOff
                 End Try
             End Try
 
+            Try
             Do
                 Thread.Sleep(3)
                 System.Windows.Forms.Application.DoEvents()
@@ -97,7 +100,7 @@ Partial Public Class Form1
                 While PauseScan = True
                     System.Windows.Forms.Application.DoEvents()
                     Thread.Sleep(5)
-                    TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+                    ShowScanningPaused()
                 End While
 
                 If Not ClientSocket.Available = CType("0", Double) Then
@@ -112,7 +115,7 @@ Partial Public Class Form1
                             While PauseScan = True
                                 System.Windows.Forms.Application.DoEvents()
                                 Thread.Sleep(5)
-                                TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+                                ShowScanningPaused()
                             End While
 
                         Catch
@@ -125,6 +128,7 @@ Partial Public Class Form1
                             SW2.WriteLine("SingleFileScanOnHand=" & FileNewName & Path.GetExtension(TheFileOriginal) & "!^!" & TheBuildEntry)
                             SW2.flush()
                         Catch
+                            GoTo BuzOff
                         End Try
 
                         Do
@@ -157,7 +161,7 @@ Partial Public Class Form1
                             While PauseScan = True
                                 System.Windows.Forms.Application.DoEvents()
                                 Thread.Sleep(5)
-                                TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+                                ShowScanningPaused()
                             End While
                         Loop
                     ElseIf TheText > "0" And TheText <> "700" Then
@@ -178,6 +182,8 @@ Partial Public Class Form1
                     GoTo BuzOff
                 End If
             Loop
+            Catch
+            End Try
         End If
 BuzOff:
         Interlocked.Increment(ThreadsComplete)
@@ -196,6 +202,14 @@ BuzOff:
         TheText = Nothing
         TheText2 = Nothing
         ScanLocker.Release()
+    End Sub
+
+    Private Sub ShowScanningPaused()
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New MethodInvoker(AddressOf ShowScanningPaused))
+        Else
+            TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+        End If
     End Sub
 
     Public Shared Function UploadFileEx(ByVal FileToUpload As String, ByVal url As String, ByVal fileFormName As String, ByVal FileNameOnServer As String, ByVal CompressFile As Boolean) As String
@@ -248,13 +262,13 @@ BuzOff:
                 System.Text.Encoding.ASCII.GetBytes(ControlChars.CrLf + "--" + _
                 source + ControlChars.CrLf)
 
-            Dim fileStream As New System.IO.FileStream(FileToUpload, _
+            Using fileStream As New System.IO.FileStream(FileToUpload, _
                     System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim length As Long = bpostHeader.Length + fileStream.Length + _
                         boundaryBytes.Length
             reqStream.ContentLength = length
 
-            Dim requestStream As System.IO.Stream = reqStream.GetRequestStream()
+            Using requestStream As System.IO.Stream = reqStream.GetRequestStream()
 
             ' Write out our post header 
             requestStream.Write(bpostHeader, 0, bpostHeader.Length)
@@ -273,7 +287,7 @@ BuzOff:
                 While PauseScan = True
                     System.Windows.Forms.Application.DoEvents()
                     Thread.Sleep(5)
-                    My.Forms.Form1.TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+                    My.Forms.Form1.ShowScanningPaused()
                 End While
 
                 ' Write chunk to output stream
@@ -286,12 +300,15 @@ BuzOff:
             End While
 
             requestStream.Write(boundaryBytes, 0, boundaryBytes.Length)
-            Dim responder As Net.WebResponse = reqStream.GetResponse()
+            End Using
+            Using responder As Net.WebResponse = reqStream.GetResponse()
             Dim s As Stream = responder.GetResponseStream()
             Dim sr As StreamReader = New StreamReader(s)
+            sr.Close()
+            End Using
 
             fileStream.Close()
-            responder.Close()
+            End Using
 
             Return True
         Catch

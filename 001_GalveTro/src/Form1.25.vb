@@ -45,7 +45,7 @@ Partial Public Class Form1
                 Do While PauseScan = True
                     Application.DoEvents()
                     Thread.Sleep(5)
-                    TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Paused", "")
+                    ShowScanningPaused()
                 Loop
 
                 Dim FileExt As String = LCase(Path.GetExtension(File))
