@@ -54,7 +54,7 @@ Partial Public Class Form1
                 If InStr(Lines(ByeBu), "!&!700") <> 0 Then
                     Dim MD5SS As String() = Split(Lines(ByeBu), "!&!")
                     ' Entries marked 700 are added to bp_a.dat so later runs can find them there.
-                    If Array.IndexOf(CheckArray, MD5SS(0)) = 0 Or Array.IndexOf(CheckArray, MD5SS(0)) = -1 Then
+                    If Array.IndexOf(CheckArray, MD5SS(0)) = -1 Then
                         Dim VirusPath As String = InstallDirIS & "bp_a.dat"
                         Dim objWriter As New System.IO.StreamWriter(VirusPath, True)
                         objWriter.WriteLine(MD5SS(0))
