@@ -234,8 +234,8 @@ Partial Public Class Form1
         SetupGrid.AddItem("     " & LanguageConversionForImagePaths("System.String", "Display Threat Notifications", ""))
         SetupGrid.SetCellStyle((SetupGrid.Rows.Count - 1), 1, "CheckBox")
 
-        SetupGrid.AddItem("     " & LanguageConversionForImagePaths("System.String", "Notification Window Transparency", "") & vbTab & "100 Percent")
-        ' This list is translated, while the starting cell text "100 Percent" is not.
+        SetupGrid.AddItem("     " & LanguageConversionForImagePaths("System.String", "Notification Window Transparency", "") & vbTab & LanguageConversionForImagePaths("System.String", "100 Percent", ""))
+        ' This list is translated, and so is the starting cell text "100 Percent".
         styComboTransparent.ComboList = LanguageConversionForImagePaths("System.String", "100 Percent|80 Percent|50 Percent|30 Percent", "")
         SetupGrid.SetCellStyle((SetupGrid.Rows.Count - 1), 1, "ComboStyleTransparent")
 
