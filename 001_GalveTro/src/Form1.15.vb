@@ -171,6 +171,9 @@ Partial Public Class Form1
         Catch ex As Exception
         End Try
         Dim TheTime As Integer
+        Dim VerFile As StreamReader = Nothing
+        Dim FilesFile2 As StreamReader = Nothing
+        Dim ServiceController As System.ServiceProcess.ServiceController = Nothing
 
         Try
             If QuickConnectionCheck() = False Then
@@ -189,13 +192,13 @@ Partial Public Class Form1
                 UpdateStatus.Value = 0
             End If
 
-            Dim VerFile As New StreamReader(InstallDirIS & "Updates\ver.dat")
+            VerFile = New StreamReader(InstallDirIS & "Updates\ver.dat")
             Dim VERCurrent() As String = Split(VerFile.ReadLine, ".")
             Dim VERInstalled() As String = Split(Application.ProductVersion, ".")
             Dim VerCurrentNos As Integer = Val(VERInstalled(0)) + Val(VERInstalled(1)) + Val(VERInstalled(2)) + Val(VERInstalled(3))
             Dim VEROnlineNos As Integer = Val(VERCurrent(0)) + Val(VERCurrent(1)) + Val(VERCurrent(2)) + Val(VERCurrent(3))
 
-            If VerCurrentNos <> VEROnlineNos Then
+            If VerCurrentNos <> VEROnlineNos OrElse Val(VERInstalled(0)) <> Val(VERCurrent(0)) OrElse Val(VERInstalled(1)) <> Val(VERCurrent(1)) OrElse Val(VERInstalled(2)) <> Val(VERCurrent(2)) OrElse Val(VERInstalled(3)) <> Val(VERCurrent(3)) Then
                 If WindowState = FormWindowState.Minimized Then
                     NotifierMain.BalloonTipIcon = ToolTipIcon.Info
                     NotifierMain.BalloonTipTitle = "MelleDor Security"
@@ -209,7 +212,7 @@ Partial Public Class Form1
                 End Try
 
 
-                Dim ServiceController = New ServiceController
+                ServiceController = New ServiceController
                 Try
                     ServiceController = New ServiceController("MelleDor Personal Edition")
                     If ServiceController.Status = ServiceControllerStatus.Running Then ServiceController.Stop()
@@ -264,7 +267,7 @@ Partial Public Class Form1
                         End If
                     Catch : End Try
 
-                    Dim FilesFile2 As New StreamReader(InstallDirIS & "Updates\files.dat")
+                    FilesFile2 = New StreamReader(InstallDirIS & "Updates\files.dat")
                     Dim UpdateFile As String = FilesFile2.ReadLine
                     Dim CurrentFileDownloading As Integer = 1
 
@@ -280,7 +283,9 @@ Partial Public Class Form1
                                 Try : ServiceController.Start() : Catch : End Try
                                 GoTo UpdateFinished
                             End If
-                        Catch : End Try
+                        Catch
+                            GoTo UpdateFinished
+                        End Try
 
                         UpdateStatus.Value = 0
 
@@ -384,6 +389,17 @@ Partial Public Class Form1
 UpdateFinished:
         Catch ex As Exception
             CheckingCaption.Text = ""
+        Finally
+            If FilesFile2 IsNot Nothing Then FilesFile2.Close()
+            If VerFile IsNot Nothing Then VerFile.Close()
+            If ServiceController IsNot Nothing Then
+                Try
+                    ServiceController.Start()
+                Catch : End Try
+                Try
+                    ChannelServices.RegisterChannel(channel, False)
+                Catch : End Try
+            End If
         End Try
         StopUpdate()
     End Sub
