@@ -295,7 +295,7 @@ Partial Public Class Form1
             ' When injected, the menu offers "Disable Protection" whatever the mode.
             If Disable_Enable.Text <> LanguageConversionForImagePaths("System.String", "Disable Protection", "") Then
                 Disable_Enable.Text = LanguageConversionForImagePaths("System.String", "Disable Protection", "")
-                NotifierMain.Icon = NotifierEnabled.Icon
+                If ModeIn <> "Disabled" Then NotifierMain.Icon = NotifierEnabled.Icon
             End If
         Else
             If Disable_Enable.Text <> LanguageConversionForImagePaths("System.String", "Enable Protection", "") Then
