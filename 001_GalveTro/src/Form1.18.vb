@@ -16,6 +16,7 @@ Partial Public Class Form1
             Rename(FileToUpload & "temp", FileToUpload)
         End If
 
+        Dim FileBeingSend As FileStream = Nothing
         Try
             Dim fileInfo As New Uri(url & "?filename=" & FileNameOnServer)
             Dim boundary As String = "----------" & DateTime.Now.Ticks.ToString("x")
@@ -46,7 +47,7 @@ Partial Public Class Form1
             Dim matterDataBuffer As Byte() = System.Text.Encoding.UTF8.GetBytes(matterDataHeader)
             Dim NewLine As Byte() = System.Text.Encoding.ASCII.GetBytes(vbCrLf & "--" & boundary & vbCrLf)
 
-            Dim FileBeingSend As New FileStream(FileToUpload, FileMode.Open, FileAccess.Read)
+            FileBeingSend = New FileStream(FileToUpload, FileMode.Open, FileAccess.Read)
 
             Dim TotalLength As Long = matterDataBuffer.Length + FileBeingSend.Length + NewLine.Length
 
@@ -90,16 +91,19 @@ Partial Public Class Form1
             'to terminate the web form transmission 
 
             strm.Write(NewLine, 0, NewLine.Length)
+            strm.Close()
 
             Dim webResponse As System.Net.WebResponse = webRequest.GetResponse()
             Dim respStream As System.IO.Stream = webResponse.GetResponseStream
             Dim respReader As System.IO.StreamReader = New System.IO.StreamReader(respStream)
+            respReader.Close()
             FileBeingSend.Close()
             webResponse.Close()
             ThePBValue = ThePBMax
 
             Return True
         Catch
+            If FileBeingSend IsNot Nothing Then FileBeingSend.Close()
             Return False
         End Try
 
@@ -169,6 +173,7 @@ Partial Public Class Form1
                 StreamSend.Flush()
             Catch
                 Try
+                    SendData.Close()
                     SendData = New System.Net.Sockets.TcpClient
                     If Not SendData.Connected Then SendData.Connect(theServer, "7600")
 
@@ -176,7 +181,7 @@ Partial Public Class Form1
                     StreamSend.WriteLine("HybridScan=" & ThisHash)
                     StreamSend.Flush()
                 Catch
-
+                    GoTo ExitScan
                 End Try
             End Try
 
@@ -208,7 +213,7 @@ Partial Public Class Form1
                             OutPutCmd.Flush()
 
                         Catch
-
+                            GoTo ExitScan
                         End Try
 
 
@@ -391,7 +396,7 @@ ExitScan:
         If ThisService.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
             ThisService.Start()
             Do While iCounter < 100
-                ThisService = New ServiceProcess.ServiceController("MelleDor Personal Edition")
+                ThisService.Refresh()
                 iCounter += 1
                 Thread.Sleep(1)
                 Application.DoEvents()
