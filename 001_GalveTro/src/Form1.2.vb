@@ -110,12 +110,13 @@ Public Shared TheInternalCount As Integer = 0
     Private Sub OnTimedEvent(ByVal state As Object)
 
         On Error Resume Next
-        ' The callback writes to controls directly, so the cross-thread check is switched off
-        ' first.
-        System.Windows.Forms.Control.CheckForIllegalCrossThreadCalls = False
-
 
         If ScanIsRunning = False Then
+            Exit Sub
+        End If
+
+        If Me.InvokeRequired Then
+            Me.BeginInvoke(New TimerCallback(AddressOf OnTimedEvent), New Object() {state})
             Exit Sub
         End If
 
@@ -127,12 +128,12 @@ Public Shared TheInternalCount As Integer = 0
             TrackingDetected.Text = Interlocked.Read(CookieCount)
             SuspiciousFilesMain.Text = Interlocked.Read(SuspiciousCount)
             If ThreatsDetected.Text > "0" Then
-                ThreatsDetected.Font = New Font(Me.Font, FontStyle.Bold)
-                ThreatsDetectedGrid.Font = New Font(Me.Font, FontStyle.Bold)
+                If Not ThreatsDetected.Font.Bold Then ThreatsDetected.Font = New Font(Me.Font, FontStyle.Bold)
+                If Not ThreatsDetectedGrid.Font.Bold Then ThreatsDetectedGrid.Font = New Font(Me.Font, FontStyle.Bold)
             End If
             If SuspiciousFilesMain.Text > "0" Then
-                SuspiciousFilesMain.Font = New Font(Me.Font, FontStyle.Bold)
-                SuspiciousFiles.Font = New Font(Me.Font, FontStyle.Bold)
+                If Not SuspiciousFilesMain.Font.Bold Then SuspiciousFilesMain.Font = New Font(Me.Font, FontStyle.Bold)
+                If Not SuspiciousFiles.Font.Bold Then SuspiciousFiles.Font = New Font(Me.Font, FontStyle.Bold)
 
             End If
             If OnFile <> "" Then
