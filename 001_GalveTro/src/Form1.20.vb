@@ -73,11 +73,13 @@ Partial Public Class Form1
             ' returns Nothing and the error on SetValue is skipped.
             Dim KeyNew1 As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\ControlSet001\services\MpsSvc", True)
             KeyNew1.SetValue("Start", 3, RegistryValueKind.DWord)
+            KeyNew1.Close()
         Else
             FirewallSwitchLabel.Text = "On"
             FirewallSwitch.BackgroundImage = My.Resources.OnSwitch
             Dim KeyNew1 As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\ControlSet001\services\MpsSvc", True)
             KeyNew1.SetValue("Start", 2, RegistryValueKind.DWord)
+            KeyNew1.Close()
             If Environment.OSVersion.Version.Build = 7600 Then
                 If _FirewallService.Status = ServiceControllerStatus.Stopped Then
                     _FirewallService.Start()
@@ -88,6 +90,8 @@ Partial Public Class Form1
                 End If
             End If
         End If
+        _FirewallService.Dispose()
+        MyOtherProcess.Dispose()
         FirewallSwitch.Enabled = True
     End Sub
 #End Region
