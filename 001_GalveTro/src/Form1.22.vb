@@ -42,8 +42,8 @@ Partial Public Class Form1
         ThreatNameStyle.Font = New Font("Arial", 8, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
 
 
-        ' A ThreatOnNum of 0 or 1 means the first page, which always reads indexes 0 to 200, so up
-        ' to 201 records.
+        ' A ThreatOnNum of 0 or 1 means the first page, which reads indexes 0 to 200, or fewer if
+        ' the list is shorter, so up to 201 records.
         If ThreatOnNum = 1 Or ThreatOnNum = 0 Then
 
             SetupThreatGrid()
@@ -54,7 +54,7 @@ Partial Public Class Form1
             ' visible button could start this handler again partway through a page.
             NextClick.Visible = False
             BackClick.Visible = False
-            For A As Integer = 0 To 200
+            For A As Integer = 0 To Math.Min(200, ThreatsArray.Count - 1)
                 System.Windows.Forms.Application.DoEvents()
                 ' This waits while the scan is paused. PauseScan can only change through events
                 ' handled by DoEvents, and Sleep(5) keeps the wait from spinning the CPU.
@@ -122,8 +122,8 @@ Partial Public Class Form1
             ThreatGrid.Redraw() = False
             NextClick.Visible = False
             BackClick.Visible = False
-            ' This range covers up to 401 indexes. For example, ThreatOnNum = 201 reads 1 to 401.
-            For A As Integer = (ThreatOnNum - 200) To (ThreatOnNum + 200)
+            ' This range covers 200 indexes. For example, ThreatOnNum = 201 reads 201 to 400.
+            For A As Integer = ThreatOnNum To (ThreatOnNum + 199)
                 System.Windows.Forms.Application.DoEvents()
                 While PauseScan = True
                     System.Windows.Forms.Application.DoEvents()
@@ -241,7 +241,7 @@ Partial Public Class Form1
             ThreatOnNum += 200
         Else
             ' The end of the range simplifies to ThreatsArray.Count.
-            OfNumbers.Text = CStr(ThreatOnNum) & " - " & CStr(ThreatsArray.Count - ThreatOnNum + ThreatOnNum)
+            OfNumbers.Text = CStr(Math.Max(ThreatOnNum, 1)) & " - " & CStr(ThreatsArray.Count - ThreatOnNum + ThreatOnNum)
             ' In VB, CInt(True) is -1 and CInt(False) is 0. ThreatOnNum therefore becomes -1 if it
             ' was 1, and 0 otherwise.
             ThreatOnNum = CInt(ThreatOnNum = 1)
