@@ -112,7 +112,10 @@ Public Class WhitelistTests
         GetType(Control).GetMethod("OnDragEnter", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main.WhitelistGrid, {Enter})
         Assert.AreEqual(DragDropEffects.Copy, Enter.Effect)
 
+        Dim Progress As pbar.GaugeThisBar = GalveTro.My.MyProject.Forms.WhitelistAddStatus.WhiteProgress
         Raise("WhitelistGrid_DragDrop", Files(Tool, Path.Combine(Work, "app"), Path.Combine(Work, "b.lnk")))
+        Assert.AreEqual(3, Progress.MaxValue)
+        Assert.AreEqual(Progress.MaxValue, Progress.Value, "one step a file")
         Dim WlDat As New C1FlexGrid
         WlDat.LoadGrid(Form1.InstallDirIS & "wl.dat", FileFormatEnum.Binary, FileFlags.None)
         For Each Added As String In {Tool, InFolder, Target}

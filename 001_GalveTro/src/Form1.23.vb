@@ -195,6 +195,7 @@ Partial Public Class Form1
                         End If
                     End If
                 Else
+                    WhitelistAddStatus.WhiteProgress.Value += 1
                     TheMD5 = MD5_ver2.MD5File2([Each])
                     ' TempCollection is keyed by MD5, so identical content dropped more than once
                     ' in one drop is handled only once. It is cleared before and after each drop.
@@ -234,7 +235,6 @@ Partial Public Class Form1
             End If
 
             Application.DoEvents()
-            WhitelistAddStatus.WhiteProgress.Value += 1
         Next
         WhitelistAddStatus.WhiteStatus.Text = "Saving Results..."
         LoadedWL = Nothing
