@@ -246,7 +246,7 @@ Partial Public Class Form1
 
         End If
 
-        TheStatus.Text = LanguageConversionForImagePaths("System.String", "Canceled", "")
+        TheStatus.Text = ""
 
         ' The sort must come before the column move, because column 4 means the severity column
         ' only until the move. Single-digit severities sort the same as text or as numbers.
