@@ -145,7 +145,13 @@ Partial Public Class Form1
         FirstRunForm.TheOfSteps = "3 - 6"
         Result = UploadAndScan(Application.StartupPath & "\" & SubDir & ".dat", Server)
         FirstRunForm.TheOfSteps = "4 - 6"
-        DownloadChunksNoPbar("http://" & Server & ":7601/ScanMe/" & "DONE_" & Result, InstallDirIS & Phase1 & ".dat")
+        If Result = Nothing OrElse Not DownloadChunksNoPbar("http://" & Server & ":7601/ScanMe/" & "DONE_" & Result, InstallDirIS & Phase1 & ".dat") Then
+            MsgBox(LanguageConversionForImagePaths("System.String", "Please connect to the internet before scanning your computer.", ""), MsgBoxStyle.Information)
+            StopScan = True
+            Kill(Application.StartupPath & "\" & SubDir & ".dat")
+            Kill(Application.StartupPath & "\" & Phase1 & ".dat")
+            Exit Sub
+        End If
         FirstRunForm.TheOfSteps = "5 - 6"
         RemoveGoodsFromMainList(Application.StartupPath & "\" & Phase1 & ".dat")
         FirstRunForm.TheOfSteps = "6 - 6"
