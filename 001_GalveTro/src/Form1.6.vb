@@ -340,8 +340,8 @@ Partial Public Class Form1
             .Cols.Count = 4
         End With
 
-        WhitelistGrid.Styles.NewRow.Trimming = StringTrimming.EllipsisCharacter
-        WhitelistGrid.Styles.Normal.Trimming = StringTrimming.EllipsisCharacter
+        QuarantinedGrid.Styles.NewRow.Trimming = StringTrimming.EllipsisCharacter
+        QuarantinedGrid.Styles.Normal.Trimming = StringTrimming.EllipsisCharacter
 
         If Dir(InstallDirIS & "Quar.dat", FileAttribute.Normal) <> "" Then
             QuarantinedGrid.LoadGrid(InstallDirIS & "Quar.dat", C1.Win.C1FlexGrid.FileFormatEnum.Binary, C1.Win.C1FlexGrid.FileFlags.None)
