@@ -753,8 +753,8 @@ Partial Public Class Form1
                         If objStatus = "All" Then
                             Return "All"
                         End If
-                        If objStatus = "All" Then
-                            Return "Todo"
+                        If objStatus = "Todo" Then
+                            Return "All"
                         End If
                     End If
                     ' Here the Password choices are matched in Spanish only. An English "Enabled"
@@ -1267,7 +1267,8 @@ Partial Public Class Form1
 
                 End If
 
-                ' Spanish images come from the resources ending in "SP" or "s". "DragDrop1" uses
+                ' Spanish images come from the resources ending in "SP" or "s", except a few hover
+                ' and history images that use the English resource. "DragDrop1" uses
                 ' DragDrop1s for every state.
                 If objectType = "System.Drawing.Bitmap" Then
                     If objectName = "DragDrop1" Then Return My.Resources.DragDrop1s
@@ -1315,6 +1316,9 @@ Partial Public Class Form1
                         If objectName = "blanksettingscol" Then
                             Return My.Resources.blanksettingscolDownSP
                         End If
+                        If objectName = "HistoryButton" Then
+                            Return My.Resources.historysON
+                        End If
 
                         If objectName = "WhitelistButton" Then
                             Return My.Resources.rulesetONs
@@ -1346,7 +1350,10 @@ Partial Public Class Form1
                             Return My.Resources.QUARANTINEDON1SP
                         End If
                         If objectName = "scanning" Then
-                            Return My.Resources.scanMouOvrSP
+                            Return My.Resources.scanningMouOvr
+                        End If
+                        If objectName = "protection" Then
+                            Return My.Resources.protectionMouOvr
                         End If
 
                         If objectName = "update" Then
@@ -1399,6 +1406,9 @@ Partial Public Class Form1
                         End If
                         If objectName = "WhitelistButton" Then
                             Return My.Resources.rulesetOFFs
+                        End If
+                        If objectName = "HistoryButton" Then
+                            Return My.Resources.historysOFF
                         End If
                     End If
                 End If
