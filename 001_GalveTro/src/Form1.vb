@@ -137,7 +137,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Drops one load reference. The module is unmapped only when its reference count reaches zero.
     ''' </summary>
-    <DllImport("kernel32", EntryPoint:="FreeLibrary", CallingConvention:=CallingConvention.Cdecl)> _
+    <DllImport("kernel32", EntryPoint:="FreeLibrary", CallingConvention:=CallingConvention.StdCall)> _
     Private Shared Function FreeLibrary(ByVal hModule As IntPtr) As Boolean
     End Function
     Private MD5Locker As System.Threading.Semaphore
