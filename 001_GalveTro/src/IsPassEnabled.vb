@@ -11,7 +11,7 @@ Module IsPassEnabled
         'Find Secure State In MACHINE Level Registry
         Dim TheSecureState As String = String.Empty
         Dim OurRegKey As RegistryKey
-        OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", True)
+        OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", False)
         TheSecureState = OurRegKey.GetValue("Secure", "n00b", RegistryValueOptions.DoNotExpandEnvironmentNames)
         OurRegKey.Close()
 
@@ -38,6 +38,8 @@ Module IsPassEnabled
 
 
         OurRegKey.Close()
+
+        If Err.Number <> 0 Then Exit Sub
 
         Form1.SetupGrid.Item(12, 1) = Form1.LanguageConversionForImagePaths("System.String", "Enabled", "")
 
@@ -75,7 +77,7 @@ Module IsPassEnabled
         'Find Stored Password In MACHINE Level Registry
         Dim TheMainPassHashed As String
         Dim OurRegKey As RegistryKey
-        OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", True)
+        OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", False)
         TheMainPassHashed = OurRegKey.GetValue("String", "n00b", RegistryValueOptions.DoNotExpandEnvironmentNames)
         OurRegKey.Close()
 
