@@ -37,7 +37,7 @@ Module LookupCert
         Dim splitty As String() = Split(Certs, "!*!")
 
         Dim Subject As String = splitty(0)
-        Dim Issuer As String = ""
+        Dim Issuer As String = splitty(1)
 
         If Subject = "" Or Subject = Nothing Then
             Form1.TheCertResult = "NotFound"
@@ -93,6 +93,7 @@ Module LookupCert
                 writer1.Flush()
             Catch
                 Try
+                    TheClient2.Close()
                     TheClient2 = New TcpClient
                     If TheClient2.Connected = False Then
                         TheClient2.Connect(ForMailServer, "7600")
@@ -109,13 +110,13 @@ MyLoop:
             Application.DoEvents()
             Thread.Sleep(3)
 
-            If Not TheClient2.Available = "0" Then
+            If TheClient2.Connected AndAlso Not TheClient2.Available = "0" Then
                 read = New StreamReader(TheClient2.GetStream())
                 messaged = read.ReadLine()
 
                 Form1.TheCertResult = messaged
 
-            Else
+            ElseIf TheClient2.Connected Then
                 GoTo MyLoop
             End If
 
@@ -174,6 +175,7 @@ MyLoop:
                     End If
                 Catch ex As Exception
                     ' Failed to verify signature of file -- error.
+                    If wasHiddenOrSystem Then SetAttribHiddenSystem(TheFile)
                     VerifySigner = "Unknown!*!Unknown"
                     Exit Function
                 End Try
