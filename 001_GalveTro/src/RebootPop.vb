@@ -101,7 +101,6 @@ Public Class RebootPop
         ' Hide first so the popup is gone while Restart runs.
         Me.Hide()
         modToken.Restart()
-        modToken.Restart()
         Me.Close()
 
     End Sub
