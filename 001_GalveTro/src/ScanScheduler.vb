@@ -190,9 +190,9 @@ Public Class ScanScheduler
         End Try
 
         Try
-            TheScanBox.Text = Form1.LanguageConversionForImagePaths("System.String", CType(reg.GetString("Schedule", "Type", "Quick"), String), "")
-            ' The default time is "1 AM" only when Language is empty. Otherwise it is "04:00".
-            If Form1.Language = "" Then
+            TheScanBox.Text = Form1.LanguageConversionForImagePaths("System.String", CType(reg.GetString("Schedule", "Type", "Quick Scan"), String), "")
+            ' The default time is "1 AM" when Language is empty or "es-ES". Otherwise it is "04:00".
+            If Form1.Language = "" Or Form1.Language = "es-ES" Then
                 TheTimeBox.Text = reg.GetString("Schedule", "Time", "1 AM")
             Else
                 TheTimeBox.Text = reg.GetString("Schedule", "Time", "04:00")
@@ -276,8 +276,8 @@ Public Class ScanScheduler
         ' This runs after the block above so that the Daily rule overrides the day box being
         ' enabled.
         If ScheduleEnabled.CheckState = CheckState.Checked Then
-            ' The day box is disabled only when the shown text is exactly "Daily".
-            If TheRepeatBox.Text = "Daily" Then
+            ' The day box is disabled only when the first (Daily) item is selected.
+            If TheRepeatBox.SelectedIndex = 0 Then
                 TheDateBox.Enabled = False
             Else
                 TheDateBox.Enabled = True
@@ -289,7 +289,7 @@ Public Class ScanScheduler
     Private Sub TheRepeatBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TheRepeatBox.SelectedIndexChanged
         On Error Resume Next
         If ScheduleEnabled.CheckState = CheckState.Checked Then
-            If TheRepeatBox.Text = "Daily" Then
+            If TheRepeatBox.SelectedIndex = 0 Then
                 TheDateBox.Enabled = False
             Else
                 TheDateBox.Enabled = True
