@@ -192,7 +192,7 @@ Public Class SignupForm
 
     Private Sub Back2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Back2.Click
         On Error Resume Next
-        Page2.Visible = True
+        Page2.Visible = False
         Page3.Visible = False
         Page4.Visible = False
         Page1.Visible = True
@@ -229,43 +229,43 @@ Public Class SignupForm
     End Sub
 
     Private Sub LoginPassword_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles LoginPassword.MouseClick
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(LoginPassword)
     End Sub
 
     Private Sub LoginPassword_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles LoginPassword.TextChanged
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(LoginPassword)
     End Sub
 
     Private Sub SignupFirstName_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SignupFirstName.MouseClick
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(SignupFirstName)
     End Sub
 
     Private Sub SignupFirstName_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SignupFirstName.TextChanged
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(SignupFirstName)
     End Sub
 
     Private Sub SignupLastName_MouseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignupLastName.MouseClick
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(SignupLastName)
     End Sub
 
     Private Sub SignupLastName_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignupLastName.TextChanged
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(SignupLastName)
     End Sub
 
     Private Sub SignupPassword_MouseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignupPassword.MouseClick
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(SignupPassword)
     End Sub
 
     Private Sub SignupPassword_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignupPassword.TextChanged
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(SignupPassword)
     End Sub
 
     Private Sub SignupPassword2_MouseClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignupPassword2.MouseClick
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(SignupPassword2)
     End Sub
 
     Private Sub SignupPassword2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SignupPassword2.TextChanged
-        ttHint.Hide(SignupEmail)
+        ttHint.Hide(SignupPassword2)
     End Sub
 
     Private Sub Purchase_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Purchase.CheckedChanged
