@@ -246,8 +246,7 @@ On Error Resume Next
 			Set
 On Error Resume Next
 				If (isEmbedded = False) Then
-					CheckIfProperClass(Nothing, value, Nothing)
-					PrivateLateBoundObject.Path = value
+					If (CheckIfProperClass(Nothing, value, Nothing) = True) Then PrivateLateBoundObject.Path = value
 				End If
 			End Set
 		End Property
@@ -1543,12 +1542,12 @@ On Error Resume Next
 		
 	Private Sub InitializeObject(mgmtScope As ManagementScope, path As ManagementPath, getOptions As ObjectGetOptions)
         Initialize()
-On Error Resume Next
 		If ((Not (path) Is Nothing)) Then
 			If (CheckIfProperClass(mgmtScope, path, getOptions) <> true) Then
 				Throw New ArgumentException("Class name does not match.")
 			End If
 		End If
+On Error Resume Next
 		' The instance data is fetched from WMI when a property is first read, not at this point.
 		PrivateLateBoundObject = New System.Management.ManagementObject(mgmtScope, path, getOptions)
 		PrivateSystemProperties = New ManagementSystemProperties(PrivateLateBoundObject)
@@ -1743,7 +1742,9 @@ On Error Resume Next
 			inParams("ProcessStartupInformation") = ProcessStartupInformation
 			
 			' Execute the method and obtain the return values.
+            Err.Clear()
             Dim outParams As System.Management.ManagementBaseObject = classTemp.InvokeMethod("Create", inParams, Nothing)
+            Dim invokeError As Exception = Err.GetException()
 			
 			' If InvokeMethod failed, outParams is Nothing, this read is skipped under On Error
 			' Resume Next, and the restore below still runs.
@@ -1751,6 +1752,10 @@ On Error Resume Next
 			
 			' Restore original system setting for EnablePrivileges property
             classTemp.Scope.Options.EnablePrivileges = enablePrivileges
+            If (Not (invokeError) Is Nothing) Then
+                On Error GoTo 0
+                Throw invokeError
+            End If
 			
 			Return CType(outParams.Properties("ReturnValue").Value, UInt32)
             
@@ -2099,7 +2104,7 @@ On Error Resume Next
 On Error Resume Next
             privColObj.CopyTo(array, index)
             Dim nCtr As Integer
-            For nCtr = 0 To array.Length - 1
+            For nCtr = index To index + privColObj.Count - 1
                 array.SetValue(New Process(CType(array.GetValue(nCtr), ManagementObject)), nCtr)
             Next nCtr
         End Sub
