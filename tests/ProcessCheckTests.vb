@@ -90,6 +90,15 @@ Public Class ProcessCheckTests
     End Sub
 
     <Test>
+    Public Sub CommandShellFromTheBrowserIsDeniedAndTheServiceGoesOn()
+        Dim Shell As String = Folder & "CMD.EXE"
+        File.WriteAllText(Shell, Shell)
+        Service1.CurrentMode = "Discovery"
+        Assert.AreEqual("denied", ImportedFunctions.PostLaunchRequest(Folder & "IEXPLORE.EXE", Shell, "", 20000))
+        Assert.AreEqual("allowed", Launch("Discovery"))
+    End Sub
+
+    <Test>
     Public Sub StoppedAllowsEvenABlacklistedProgram()
         Dim Hash As String = MD5_ver2.MD5File2(Program)
         Service1.BlackProcCollection.Add(Hash, Hash)

@@ -168,6 +168,7 @@ Public Class Service1
     Public Shared CurrentMode As String
     Public Shared BlockedProcsNum As Long
     Public Shared HashBack As String
+    Private Shared HashLock As New Object
     Public Shared FileSent As Boolean
     Public Shared LearnedProcsNum As Long
     Public Shared MiddleManRec As IMiddleman
@@ -417,11 +418,12 @@ Public Class Service1
         Dim iBytesRead As Integer
 
         Dim strservername As String = Nothing
+        Dim DLresponse As HttpWebResponse = Nothing
 
         Try
             Dim DLrequest As HttpWebRequest = WebRequest.Create(sURL)
-            Dim DLresponse As HttpWebResponse = DLrequest.GetResponse()
-            Dim dlStream As Stream = DLrequest.GetResponse().GetResponseStream()
+            DLresponse = DLrequest.GetResponse()
+            Dim dlStream As Stream = DLresponse.GetResponseStream()
 
             Do
                 iBytesRead = dlStream.Read(sBuffer, 0, 1000) 'get chunk
@@ -430,10 +432,14 @@ Public Class Service1
             Loop While Not iBytesRead = 0 'loop untill done
 
             dlStream.Close()
+            DLresponse.Close()
             Fs.Close() 'close write stream
             Return True
 
         Catch
+            If DLresponse IsNot Nothing Then DLresponse.Close()
+            Fs.Close()
+            File.Delete(Filename)
             Return False
         End Try
 
@@ -495,7 +501,7 @@ Public Class Service1
                 If WhatLangToLoad = "English" Or WhatLangToLoad = "" Then
                     Registry.ClassesRoot.CreateSubKey("Folder\shell\Scan with MelleDor Security")
                     rkReg = rkApp.OpenSubKey("Folder\shell\Scan with MelleDor Security", True)
-                    rkReg.SetValue("", "@ = ""Scan with MelleDor Security""", RegistryValueKind.String)
+                    rkReg.SetValue("", "Scan with MelleDor Security", RegistryValueKind.String)
                     Registry.ClassesRoot.CreateSubKey("Folder\shell\Scan with MelleDor Security\command")
                     rkReg = rkApp.OpenSubKey("Folder\shell\Scan with MelleDor Security\command", True)
                     rkReg.SetValue("", """" & "C:\" & ProgramFilesVar & " (x86)\MelleDor Security\MelleDor Personal\rc.exe" & """" & " ""%1""")
@@ -509,7 +515,7 @@ Public Class Service1
                 If WhatLangToLoad = "Spanish (LA)" Or WhatLangToLoad = "Spanish (Spain)" Then
                     Registry.ClassesRoot.CreateSubKey("Folder\shell\Escanear con MelleDor Security")
                     rkReg = rkApp.OpenSubKey("Folder\shell\Escanear con MelleDor Security", True)
-                    rkReg.SetValue("", "@ = ""Escanear con MelleDor Security""", RegistryValueKind.String)
+                    rkReg.SetValue("", "Escanear con MelleDor Security", RegistryValueKind.String)
                     Registry.ClassesRoot.CreateSubKey("Folder\shell\Escanear con MelleDor Security\command")
                     rkReg = rkApp.OpenSubKey("Folder\shell\Escanear con MelleDor Security\command", True)
                     rkReg.SetValue("", """" & "C:\" & ProgramFilesVar & " (x86)\MelleDor Security\MelleDor Personal\rc.exe" & """" & " ""%1""")
@@ -527,7 +533,7 @@ Public Class Service1
                 If WhatLangToLoad = "English" Or WhatLangToLoad = "" Then
                     Registry.ClassesRoot.CreateSubKey("Folder\shell\Scan with MelleDor Security")
                     rkReg = rkApp.OpenSubKey("Folder\shell\Scan with MelleDor Security", True)
-                    rkReg.SetValue("", "@ = ""Scan with MelleDor Security""", RegistryValueKind.String)
+                    rkReg.SetValue("", "Scan with MelleDor Security", RegistryValueKind.String)
                     Registry.ClassesRoot.CreateSubKey("Folder\shell\Scan with MelleDor Security\command")
                     rkReg = rkApp.OpenSubKey("Folder\shell\Scan with MelleDor Security\command", True)
                     rkReg.SetValue("", """" & "C:\" & ProgramFilesVar & "\MelleDor Security\MelleDor Personal\rc.exe" & """" & " ""%1""")
@@ -541,7 +547,7 @@ Public Class Service1
                 If WhatLangToLoad = "Spanish (LA)" Or WhatLangToLoad = "Spanish (Spain)" Then
                     Registry.ClassesRoot.CreateSubKey("Folder\shell\Escanear con MelleDor Security")
                     rkReg = rkApp.OpenSubKey("Folder\shell\Escanear con MelleDor Security", True)
-                    rkReg.SetValue("", "@ = ""Escanear con MelleDor Security""", RegistryValueKind.String)
+                    rkReg.SetValue("", "Escanear con MelleDor Security", RegistryValueKind.String)
                     Registry.ClassesRoot.CreateSubKey("Folder\shell\Escanear con MelleDor Security\command")
                     rkReg = rkApp.OpenSubKey("Folder\shell\Escanear con MelleDor Security\command", True)
                     rkReg.SetValue("", """" & "C:\" & ProgramFilesVar & "\MelleDor Security\MelleDor Personal\rc.exe" & """" & " ""%1""")
@@ -1006,6 +1012,8 @@ Public Class Service1
                 GoTo SKIPIT2
             End If
 SKIPIT:
+            System.Threading.Monitor.Enter(HashLock)
+            HashBack = Nothing
             SendMessage(TheIPCPipe, "NeedHash=" & PathOFName)
             TheWait = 0
             While HashBack = Nothing And TheWait < 1000
@@ -1014,6 +1022,7 @@ SKIPIT:
                 TheWait = TheWait + 1
             End While
             If HashBack = Nothing Or HashBack = "NONE" Then
+                System.Threading.Monitor.Exit(HashLock)
                 If BitDepth64_32.GetBitDepth = 64 Then
                     QueueName = IPCName & vbNullChar
                     CreateIPC(QueueName, proc2)
@@ -1035,6 +1044,7 @@ SKIPIT:
             ParentProcs = Path.GetFullPath(TheCurrentDescription)
             Server = TempMD5Cut(2)
             HashBack = Nothing
+            System.Threading.Monitor.Exit(HashLock)
             GoTo SKIPIT3
         End If
         CheckForDelay = False
@@ -1097,7 +1107,6 @@ SKIPIT3:
             Next
 
             CurrentProcess = Process.GetCurrentProcess()
-            CurrentProcess.Kill()
             Exit Sub
         End If
 
@@ -1258,7 +1267,7 @@ SKIPIT3:
         BlackNamesProcCollection = BlackNameProcCollection
 
         If TheLeanedProcColl.Count = 0 Then
-            For Each Proc3 In TheReg2
+            For Each Proc3 In Process.GetProcesses()
                 PathString2 = Replace(Proc3.MainModule.FileName, "\??\", Nothing)
                 CRCAll6 = MD5File2(PathString2)
                 ListAppsPath2 = CRCAll6
@@ -1512,9 +1521,11 @@ SKIPIT3:
                 QueueName = IPCName & vbNullChar
                 CreateIpcQueue(QueueName, proc2)
             End If
+            System.Threading.Monitor.Enter(TheLeanedProcColl)
             If TheLeanedProcColl.Contains(ListAppsPath) = False Then
                 TheLeanedProcColl.Add(ListAppsPath, ListAppsPath)
             End If
+            System.Threading.Monitor.Exit(TheLeanedProcColl)
 
             WriteWhitelistMOD.WriteLprocs(ListAppsPath, False)
             If IsHiddenOS = True Then
@@ -1548,6 +1559,7 @@ SKIPIT3:
                     m_TextBuffers.Append(System.Text.Encoding.Default.GetString(m_Buffer, m_ByteCounter, 127))
                     m_ByteCounter += 127
                 End While
+                m_TextBuffers.Append(System.Text.Encoding.Default.GetString(m_Buffer, m_ByteCounter, m_BufferLength - m_ByteCounter))
 
                 m_TextReader = m_TextBuffers.ToString
 
@@ -1643,7 +1655,7 @@ SKIPIT3:
         On Error Resume Next
         Static Generator As System.Random = New System.Random(Now.Millisecond)
         Dim RandomNumber As Integer
-        RandomNumber = Generator.Next(1, ScanUsing.Count)
+        RandomNumber = Generator.Next(1, ScanUsing.Count + 1)
         GetRandomServer = ScanUsing.Item(RandomNumber)
     End Function
 
@@ -1708,6 +1720,7 @@ SKIPIT3:
                 client8.Connect(ScanGateways.Item(8), 7600)
                 client8.Close()
                 ScanUsing.Add(ScanGateways.Item(8), ScanGateways.Item(8))
+                CheckForConnectivity = True
             Catch
                 CheckForConnectivity = False
             End Try
@@ -1721,6 +1734,7 @@ SKIPIT3:
                              , ByVal fileFormName As String _
                              , ByVal FileNameOnServer As String) As String
 
+        Dim fileStream As FileStream = Nothing
         Try
 
             ' add a querystring to url so the server can read the file name from it
@@ -1766,7 +1780,7 @@ SKIPIT3:
             Dim boundaryBytes As Byte() = System.Text.Encoding.ASCII.GetBytes(vbCrLf + "--" + boundary + vbCrLf)
 
             ' file to upload stream
-            Dim fileStream As FileStream = _
+            fileStream = _
               New FileStream(FileToUpload, FileMode.Open, FileAccess.Read)
 
             Dim length As Long = postHeaderBytes.Length + fileStream.Length + boundaryBytes.Length
@@ -1794,17 +1808,21 @@ SKIPIT3:
 
             requestStream.Write(boundaryBytes, _
                   0, boundaryBytes.Length)
+            requestStream.Close()
 
             Dim httpWebResponse As WebResponse = httpWebRequest.GetResponse()
             Dim responseStream As Stream = _
                 httpWebResponse.GetResponseStream()
 
             Dim sr As StreamReader = New StreamReader(responseStream)
+            sr.Close()
+            httpWebResponse.Close()
 
             fileStream.Close()
 
             Return True
         Catch
+            If fileStream IsNot Nothing Then fileStream.Close()
 
             Return False
         End Try
