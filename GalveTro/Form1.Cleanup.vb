@@ -200,7 +200,7 @@ Partial Public Class Form1
         Dim kk As Boolean
         Dim B As Integer
 
-        Dim lwargh As Boolean
+        Dim RebootScheduled As Boolean
         Dim Random1 As String
 
         Dim TheSize As Long
@@ -235,7 +235,7 @@ Partial Public Class Form1
                         ' last three characters and appends "qar": "C:\x\bad.exe" becomes
                         ' "<InstallDirIS>Quarantine\<Random1>_bad.qar".
                         MoveFileEx(DirPath, InstallDirIS & "Quarantine\" & Random1 & "_" & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
-                        lwargh = True
+                        RebootScheduled = True
                         ThreatsNeedReboot = ThreatsNeedReboot + 1
                     Else
                         File.Move(DirPath, InstallDirIS & "Quarantine\" & Random1 & "_" & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"))
@@ -243,7 +243,7 @@ Partial Public Class Form1
                         ' scheduled for the next restart.
                         If Dir(DirPath) <> "" Then
                             MoveFileEx(DirPath, InstallDirIS & "Quarantine\" & Random1 & "_" & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
-                            lwargh = True
+                            RebootScheduled = True
                             ThreatsNeedReboot = ThreatsNeedReboot + 1
                         Else
                             ThreatsQuar = ThreatsQuar + 1
@@ -259,14 +259,14 @@ Partial Public Class Form1
                         ' this process is released before the move is scheduled.
                         kk = FreeLibrary(GetModuleHandle(DirPath))
                         B = MoveFileEx(DirPath, InstallDirIS & "Quarantine\" & Random1 & "_" & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
-                        lwargh = True
+                        RebootScheduled = True
                         ThreatsNeedReboot = ThreatsNeedReboot + 1
                     Else
                         SetAttr(DirPath, vbNormal)
                         File.Move(DirPath, InstallDirIS & "Quarantine\" & Random1 & "_" & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"))
                         If Dir(DirPath) <> "" Then
                             MoveFileEx(DirPath, InstallDirIS & "Quarantine\" & Random1 & "_" & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
-                            lwargh = True
+                            RebootScheduled = True
                             ThreatsNeedReboot = ThreatsNeedReboot + 1
                         Else
                             ThreatsQuar = ThreatsQuar + 1
@@ -299,7 +299,7 @@ Partial Public Class Form1
 
                     If IsRunningStill(DirPath) Then
                         MoveFileEx(DirPath, InstallDirIS & "Quarantine\Cleanup" & Random1 & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
-                        lwargh = True
+                        RebootScheduled = True
                         ThreatsNeedReboot = ThreatsNeedReboot + 1
                     Else
 
@@ -308,7 +308,7 @@ Partial Public Class Form1
 
                         If Dir(DirPath) <> "" Then
                             MoveFileEx(DirPath, InstallDirIS & "Quarantine\Cleanup" & Random1 & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
-                            lwargh = True
+                            RebootScheduled = True
                             ThreatsNeedReboot = ThreatsNeedReboot + 1
                         Else
                             ThreatsDeleted = ThreatsDeleted + 1
@@ -323,7 +323,7 @@ Partial Public Class Form1
                             SetAttr(DirPath, vbNormal)
                             kk = FreeLibrary(GetModuleHandle(TheThreats(2)))
                             B = MoveFileEx(DirPath, InstallDirIS & "Quarantine\Cleanup" & Random1 & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
-                            lwargh = True
+                            RebootScheduled = True
                             ThreatsNeedReboot = ThreatsNeedReboot + 1
                         Else
 
@@ -332,7 +332,7 @@ Partial Public Class Form1
                             MiddleManSend.SetText(TheIPCName & "|KillFile=" & DirPath)
                             If IsRunningStill(DirPath) Then
                                 MoveFileEx(DirPath, InstallDirIS & "Quarantine\" & Random1 & Path.GetFileName(Mid(DirPath, 1, Len(DirPath) - 3) & "qar"), MoveFileFlags.MOVEFILE_DELAY_UNTIL_REBOOT)
-                                lwargh = True
+                                RebootScheduled = True
                                 ThreatsNeedReboot = ThreatsNeedReboot + 1
                             Else
                                 ThreatsDeleted = ThreatsDeleted + 1

@@ -390,7 +390,7 @@ SkipThisFile:
 
     End Function
     ''' <summary>
-    ''' This runs on a pool thread, once per queued file. Every path must reach CheapSkateSkip so
+    ''' This runs on a pool thread, once per queued file. Every path must reach ItemDone so
     ''' ThreadsComplete is counted and the MD5Locker slot is given back.
     ''' </summary>
     Public Sub MD5Worker(ByVal stateInfo As Object)
@@ -413,10 +413,10 @@ SkipThisFile:
         MD5thisFile = MD5_ver2.MD5File2(ScanThisFile)
         ' A missing hash or "NOFILE" skips both the cookie check and the BuildList entry, but
         ' still counts the item as complete.
-        If MD5thisFile = Nothing Then GoTo CheapSkateSkip
+        If MD5thisFile = Nothing Then GoTo ItemDone
 
         If MD5thisFile = "NOFILE" Then
-            GoTo CheapSkateSkip
+            GoTo ItemDone
         End If
 
 
@@ -462,7 +462,7 @@ SkipExitIf:
             End If
         End SyncLock
 
-CheapSkateSkip:
+ItemDone:
         System.Threading.Interlocked.Increment(ThreadsComplete)
         MyDataHolder = Nothing
         MD5thisFile = Nothing

@@ -86,13 +86,13 @@ Partial Public Class Form1
         Dim Server As String
         Dim SubDir As String
         'Some settings to define how to scan
-        Dim Compressed, SillyTYpeCheck As Boolean
+        Dim Compressed, ExecutablesOnly As Boolean
         Control.CheckForIllegalCrossThreadCalls = False
         ScanProgress.Value = 0
         If LanguageConversionForImagePaths("System.Windows.Forms.ComboBox", "ScanType", SetupGrid(1, 1)) = "Executables" Then
-            SillyTYpeCheck = True
+            ExecutablesOnly = True
         Else
-            SillyTYpeCheck = False
+            ExecutablesOnly = False
         End If
         If SetupGrid(3, 1) = True Then
             Compressed = True
@@ -107,11 +107,11 @@ Partial Public Class Form1
         FirstRunForm.TheOfSteps = "1 - 6"
         OnCount = 0
         TheStatus.Text = LanguageConversionForImagePaths("System.String", "Preparing To Scan...", "")
-        If RightClickScan = True Then SillyTYpeCheck = False
+        If RightClickScan = True Then ExecutablesOnly = False
         If RightClickScan = True Then Compressed = True
         For cc = 0 To UBound(MulDir)
             If MulDir(cc) <> "" Then
-                GetNumFiles(MulDir(cc), True, Compressed, SillyTYpeCheck, Nothing)
+                GetNumFiles(MulDir(cc), True, Compressed, ExecutablesOnly, Nothing)
             End If
         Next
         TheStatus.Text = LanguageConversionForImagePaths("System.String", "Scanning Your Computer...", "")
@@ -122,7 +122,7 @@ Partial Public Class Form1
 
         For cc = 0 To UBound(MulDir)
             If MulDir(cc) <> "" Then
-                Search(MulDir(cc), True, Compressed, SillyTYpeCheck, Nothing)
+                Search(MulDir(cc), True, Compressed, ExecutablesOnly, Nothing)
             End If
         Next
         Do While Interlocked.Read(SpawnedThreads) <> Interlocked.Read(ThreadsComplete)

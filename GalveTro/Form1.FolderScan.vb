@@ -31,7 +31,7 @@ Partial Public Class Form1
         Dim CleanFiles As StreamReader
         Dim RunOnceCheck As Boolean = FirstRunForm.FirstRunBool
         Dim CheckArray As String()
-        Dim ByeBu As Integer
+        Dim LineIndex As Integer
         Dim _whitelistLines As String
         Dim InputFile As New StreamReader(FileToClean)
         Dim _content As String = InputFile.ReadToEnd()
@@ -48,11 +48,11 @@ Partial Public Class Form1
         ' a trailing CrLf. With 3 records and a final CrLf, UBound is 3 and indexes 0 to 2 are
         ' read.
         ScanProgress.MaxValue = UBound(Lines) - 1
-        For ByeBu = 0 To UBound(Lines) - 1
-            ScanProgress.Value = ByeBu
-            If InStr(Lines(ByeBu), "!&!0") Or InStr(Lines(ByeBu), "!&!700") Then
-                If InStr(Lines(ByeBu), "!&!700") <> 0 Then
-                    Dim MD5SS As String() = Split(Lines(ByeBu), "!&!")
+        For LineIndex = 0 To UBound(Lines) - 1
+            ScanProgress.Value = LineIndex
+            If InStr(Lines(LineIndex), "!&!0") Or InStr(Lines(LineIndex), "!&!700") Then
+                If InStr(Lines(LineIndex), "!&!700") <> 0 Then
+                    Dim MD5SS As String() = Split(Lines(LineIndex), "!&!")
                     ' Entries marked 700 are added to bp_a.dat so later runs can find them there.
                     If Array.IndexOf(CheckArray, MD5SS(0)) = -1 Then
                         Dim VirusPath As String = InstallDirIS & "bp_a.dat"
@@ -63,17 +63,17 @@ Partial Public Class Form1
 
                 End If
                 Dim strArray() As String
-                strArray = Split(Lines(ByeBu), "!&!")
+                strArray = Split(Lines(LineIndex), "!&!")
                 ' BuildList maps path to value, and identical content can sit at several paths.
                 ' Every matching entry is removed, not just the first.
                 Do Until LockClass.BuildList.IndexOfValue(strArray(0)) = -1
                     LockClass.BuildList.RemoveAt(LockClass.BuildList.IndexOfValue(strArray(0)))
                 Loop
-            ElseIf InStr(Lines(ByeBu), "!&!Unknown") Then
+            ElseIf InStr(Lines(LineIndex), "!&!Unknown") Then
                 ' Unknown results are cached only when this is not the first run.
                 If RunOnceCheck = False Then
                     Dim strArray() As String
-                    strArray = Split(Lines(ByeBu), "!&!")
+                    strArray = Split(Lines(LineIndex), "!&!")
                     SyncLock obj
                         ' TheCacheResults is shared with other threads, so the check and the add
                         ' happen under one lock. Keys are upper-cased so lookups must upper-case
@@ -87,7 +87,7 @@ Partial Public Class Form1
             Else
 
                 Dim strArray() As String
-                strArray = Split(Lines(ByeBu), "!&!")
+                strArray = Split(Lines(LineIndex), "!&!")
                 ' Each matching path is counted and listed separately, so one value found at three
                 ' paths adds 3 to the count.
                 Do Until LockClass.BuildList.IndexOfValue(strArray(0)) = -1

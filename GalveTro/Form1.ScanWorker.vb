@@ -28,7 +28,7 @@ Partial Public Class Form1
         Dim SW1, SW2 As Object
 
         If UCase(TheFileOriginal) = InstalledPath & "\MELLEDOR.EXE" Then
-            GoTo BuzOff
+            GoTo ItemDone
         End If
 
         SyncLock obj
@@ -44,7 +44,7 @@ Partial Public Class Form1
             End If
         End SyncLock
 
-        If TheCacheResults = CStr("700") Then GoTo BuzOff
+        If TheCacheResults = CStr("700") Then GoTo ItemDone
 
         If Not TheCacheResults = LanguageConversionForImagePaths("System.String", "Unknown", "") Then
             If TheCacheResults = "1" Then
@@ -57,7 +57,7 @@ Partial Public Class Form1
             Else
                 ThreatsArray.Add(LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheCacheResults, LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheCacheResults)
             End If
-            GoTo BuzOff
+            GoTo ItemDone
         End If
 
         If Not ClientSocket.Connected Then
@@ -87,7 +87,7 @@ Partial Public Class Form1
                     SW1.WriteLine("SingleFileScan=" & TheBuildEntry)
                     SW1.Flush()
                 Catch
-                    GoTo BuzOff
+                    GoTo ItemDone
                 End Try
             End Try
 
@@ -96,7 +96,7 @@ Partial Public Class Form1
                 Thread.Sleep(3)
                 System.Windows.Forms.Application.DoEvents()
 
-                If StopScan = True Then GoTo BuzOff
+                If StopScan = True Then GoTo ItemDone
                 While PauseScan = True
                     System.Windows.Forms.Application.DoEvents()
                     Thread.Sleep(5)
@@ -109,9 +109,9 @@ Partial Public Class Form1
                     If TheText = "SendFile" Then
                         Try
                             FileNewName = GetRandomNumber() & TheMillisecond
-                            If Not CBool(UploadFileEx(TheFileOriginal, "http://" & RandomServer & ":7601/newuppoint.aspx", "file", FileNewName & Path.GetExtension(TheFileOriginal), False)) Then GoTo BuzOff
+                            If Not CBool(UploadFileEx(TheFileOriginal, "http://" & RandomServer & ":7601/newuppoint.aspx", "file", FileNewName & Path.GetExtension(TheFileOriginal), False)) Then GoTo ItemDone
 
-                            If StopScan = True Then GoTo BuzOff
+                            If StopScan = True Then GoTo ItemDone
                             While PauseScan = True
                                 System.Windows.Forms.Application.DoEvents()
                                 Thread.Sleep(5)
@@ -119,7 +119,7 @@ Partial Public Class Form1
                             End While
 
                         Catch
-                            GoTo BuzOff
+                            GoTo ItemDone
                         End Try
 
                         Try
@@ -128,7 +128,7 @@ Partial Public Class Form1
                             SW2.WriteLine("SingleFileScanOnHand=" & FileNewName & Path.GetExtension(TheFileOriginal) & "!^!" & TheBuildEntry)
                             SW2.flush()
                         Catch
-                            GoTo BuzOff
+                            GoTo ItemDone
                         End Try
 
                         Do
@@ -151,13 +151,13 @@ Partial Public Class Form1
                                     Else
                                         ThreatsArray.Add(LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheText2, LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheText2)
                                     End If
-                                    GoTo BuzOff
+                                    GoTo ItemDone
                                 ElseIf TheText2 = 0 Then
-                                    GoTo BuzOff
+                                    GoTo ItemDone
                                 End If
                             End If
 
-                            If StopScan = True Then GoTo BuzOff
+                            If StopScan = True Then GoTo ItemDone
                             While PauseScan = True
                                 System.Windows.Forms.Application.DoEvents()
                                 Thread.Sleep(5)
@@ -175,17 +175,17 @@ Partial Public Class Form1
                         Else
                             ThreatsArray.Add(LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheText, LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheText)
                         End If
-                        GoTo BuzOff
+                        GoTo ItemDone
                     ElseIf TheText = "0" Then
-                        GoTo BuzOff
+                        GoTo ItemDone
                     End If
-                    GoTo BuzOff
+                    GoTo ItemDone
                 End If
             Loop
             Catch
             End Try
         End If
-BuzOff:
+ItemDone:
         Interlocked.Increment(ThreadsComplete)
         ClientSocket.Close()
         ClientSocket2.Close()

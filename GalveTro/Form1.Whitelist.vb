@@ -377,7 +377,7 @@ Partial Public Class Form1
     ''' empty string, which callers treat as "skip".
     ''' </summary>
     Public Function GetTarget(ByVal strPath As String) As String
-        On Error GoTo JustWork
+        On Error GoTo ResolveFailed
         Dim objWSH As Object, objLnk As Object
         objWSH = CreateObject("WScript.Shell")
         objLnk = objWSH.CreateShortcut(strPath)
@@ -385,7 +385,7 @@ Partial Public Class Form1
         objLnk = Nothing
         objWSH = Nothing
         Exit Function
-JustWork:
+ResolveFailed:
         GetTarget = ""
     End Function
 
