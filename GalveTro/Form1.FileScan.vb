@@ -474,7 +474,7 @@ ItemDone:
 
         On Error Resume Next
         Dim BuildListIterator As Integer
-        Dim CurrentThreadIterator As Integer
+        Dim WaitedMs As Integer
 
         TheStatus.Text = "Deep Scanning Files"
 
@@ -523,9 +523,9 @@ ItemDone:
 
             ' This adds 5 for every 5 ms sleep, so the 60000 limit gives up after about 12000
             ' passes. That is at least 60 seconds of sleeping, plus DoEvents time.
-            CurrentThreadIterator = CurrentThreadIterator + 5
+            WaitedMs = WaitedMs + 5
 
-            If CurrentThreadIterator > 60000 Then
+            If WaitedMs > 60000 Then
                 Exit Sub
             End If
 

@@ -82,9 +82,9 @@ Partial Public Class Form1
         On Error Resume Next
         Dim Result As String
         Dim Waiter As Integer
-        Dim Phase1 As String
+        Dim ResultsName As String
         Dim Server As String
-        Dim SubDir As String
+        Dim HashListName As String
         'Some settings to define how to scan
         Dim Compressed, ExecutablesOnly As Boolean
         Control.CheckForIllegalCrossThreadCalls = False
@@ -133,30 +133,30 @@ Partial Public Class Form1
             If StopScan = True Then Exit Do
         Loop
 
-        SubDir = GetRandomNumber()
-        Phase1 = GetRandomNumber()
+        HashListName = GetRandomNumber()
+        ResultsName = GetRandomNumber()
         Server = GetRandomServer()
 
         TheStatus.Text = LanguageConversionForImagePaths("System.String", "Analyzing Results...", "")
         TheStatus.Invalidate()
         TheStatus.Refresh()
 
-        DumpFile(Application.StartupPath & "\" & SubDir & ".dat")
+        DumpFile(Application.StartupPath & "\" & HashListName & ".dat")
         FirstRunForm.TheOfSteps = "3 - 6"
-        Result = UploadAndScan(Application.StartupPath & "\" & SubDir & ".dat", Server)
+        Result = UploadAndScan(Application.StartupPath & "\" & HashListName & ".dat", Server)
         FirstRunForm.TheOfSteps = "4 - 6"
-        If Result = Nothing OrElse Not DownloadChunksNoPbar("http://" & Server & ":7601/ScanMe/" & "DONE_" & Result, InstallDirIS & Phase1 & ".dat") Then
+        If Result = Nothing OrElse Not DownloadChunksNoPbar("http://" & Server & ":7601/ScanMe/" & "DONE_" & Result, InstallDirIS & ResultsName & ".dat") Then
             MsgBox(LanguageConversionForImagePaths("System.String", "Please connect to the internet before scanning your computer.", ""), MsgBoxStyle.Information)
             StopScan = True
-            Kill(Application.StartupPath & "\" & SubDir & ".dat")
-            Kill(Application.StartupPath & "\" & Phase1 & ".dat")
+            Kill(Application.StartupPath & "\" & HashListName & ".dat")
+            Kill(Application.StartupPath & "\" & ResultsName & ".dat")
             Exit Sub
         End If
         FirstRunForm.TheOfSteps = "5 - 6"
-        RemoveGoodsFromMainList(Application.StartupPath & "\" & Phase1 & ".dat")
+        RemoveGoodsFromMainList(Application.StartupPath & "\" & ResultsName & ".dat")
         FirstRunForm.TheOfSteps = "6 - 6"
-        Kill(Application.StartupPath & "\" & SubDir & ".dat")
-        Kill(Application.StartupPath & "\" & Phase1 & ".dat")
+        Kill(Application.StartupPath & "\" & HashListName & ".dat")
+        Kill(Application.StartupPath & "\" & ResultsName & ".dat")
     End Sub
     Private Function AlreadyRunning() As Boolean
         Dim ThisProcess As Process = Process.GetCurrentProcess()

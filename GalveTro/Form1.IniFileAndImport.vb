@@ -120,7 +120,7 @@ Partial Public Class Form1
         Control.CheckForIllegalCrossThreadCalls = False
         Dim TheCurrList As New Collection
         Dim TheCurrListKeys As New Collection
-        Dim CurrentThreadNames As String = System.Threading.Thread.CurrentThread.Name
+        Dim ImportPath As String = System.Threading.Thread.CurrentThread.Name
 
         Dim RowI As Integer
 
@@ -139,14 +139,14 @@ Partial Public Class Form1
 
         ' This parses as (Dir(...) = "") = False, meaning Dir found the file. The file must also
         ' exist.
-        If Dir(CurrentThreadNames, FileAttribute.Normal) = "" = False And System.IO.File.Exists(CurrentThreadNames) = True Then
+        If Dir(ImportPath, FileAttribute.Normal) = "" = False And System.IO.File.Exists(ImportPath) = True Then
             Try
                 Me.WhitelistGrid.Redraw = False
-                Me.WhitelistGrid.LoadGrid(CurrentThreadNames, 3, CType(2 ^ 5, C1.Win.C1FlexGrid.FileFlags))
+                Me.WhitelistGrid.LoadGrid(ImportPath, 3, CType(2 ^ 5, C1.Win.C1FlexGrid.FileFlags))
                 Me.WhitelistGrid.Redraw = True
                 Me.WhitelistGrid.Refresh()
             Catch ex As Exception
-                MsgBox(LanguageConversionForImagePaths("System.String", "An error occurred importing ruleset from ", "") & CurrentThreadNames & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, Nothing)
+                MsgBox(LanguageConversionForImagePaths("System.String", "An error occurred importing ruleset from ", "") & ImportPath & vbNewLine & vbNewLine & ex.Message, MsgBoxStyle.Exclamation, Nothing)
                 ' Leaves without re-adding the earlier rows and without sending the lists to the
                 ' service.
                 Exit Sub

@@ -18,9 +18,9 @@ Partial Public Class Form1
 
         Dim FileBeingSend As FileStream = Nothing
         Try
-            Dim fileInfo As New Uri(url & "?filename=" & FileNameOnServer)
+            Dim UploadUri As New Uri(url & "?filename=" & FileNameOnServer)
             Dim boundary As String = "----------" & DateTime.Now.Ticks.ToString("x")
-            Dim webRequest As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(fileInfo), System.Net.HttpWebRequest)
+            Dim webRequest As System.Net.HttpWebRequest = DirectCast(System.Net.WebRequest.Create(UploadUri), System.Net.HttpWebRequest)
             webRequest.ContentType = "multipart/form-data; boundary=" & boundary
             webRequest.Method = "POST"
             webRequest.KeepAlive = False
@@ -45,11 +45,11 @@ Partial Public Class Form1
             Dim BytesRead As Integer
 
             Dim matterDataBuffer As Byte() = System.Text.Encoding.UTF8.GetBytes(matterDataHeader)
-            Dim NewLine As Byte() = System.Text.Encoding.ASCII.GetBytes(vbCrLf & "--" & boundary & vbCrLf)
+            Dim EndBoundary As Byte() = System.Text.Encoding.ASCII.GetBytes(vbCrLf & "--" & boundary & vbCrLf)
 
             FileBeingSend = New FileStream(FileToUpload, FileMode.Open, FileAccess.Read)
 
-            Dim TotalLength As Long = matterDataBuffer.Length + FileBeingSend.Length + NewLine.Length
+            Dim TotalLength As Long = matterDataBuffer.Length + FileBeingSend.Length + EndBoundary.Length
 
             webRequest.ContentLength = TotalLength
             Dim strm As System.IO.Stream = webRequest.GetRequestStream()
@@ -90,7 +90,7 @@ Partial Public Class Form1
             'now add the end boundary 
             'to terminate the web form transmission 
 
-            strm.Write(NewLine, 0, NewLine.Length)
+            strm.Write(EndBoundary, 0, EndBoundary.Length)
             strm.Close()
 
             Dim webResponse As System.Net.WebResponse = webRequest.GetResponse()

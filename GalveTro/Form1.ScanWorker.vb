@@ -23,8 +23,8 @@ Partial Public Class Form1
         Dim TheFileOriginal As String = TheData.Data
         TheMillisecond = CStr(Now.Millisecond)
         InstalledPath = UCase(Application.StartupPath)
-        Dim TheBuildEntry As String
-        Dim TheCacheResults As Object
+        Dim FileHash As String
+        Dim CachedResult As Object
         Dim SW1, SW2 As Object
 
         If UCase(TheFileOriginal) = InstalledPath & "\MELLEDOR.EXE" Then
@@ -32,30 +32,30 @@ Partial Public Class Form1
         End If
 
         SyncLock obj
-            TheBuildEntry = CStr(LockClass.BuildList(UCase(TheFileOriginal)))
-            If TheBuildEntry = Nothing Then
-                TheCacheResults = LanguageConversionForImagePaths("System.String", "Unknown", "")
+            FileHash = CStr(LockClass.BuildList(UCase(TheFileOriginal)))
+            If FileHash = Nothing Then
+                CachedResult = LanguageConversionForImagePaths("System.String", "Unknown", "")
             Else
-                If LockClass.TheCacheResults.ContainsKey(UCase(TheBuildEntry)) Then
-                    TheCacheResults = LockClass.TheCacheResults(LockClass.BuildList(UCase(TheFileOriginal)))
+                If LockClass.TheCacheResults.ContainsKey(UCase(FileHash)) Then
+                    CachedResult = LockClass.TheCacheResults(LockClass.BuildList(UCase(TheFileOriginal)))
                 Else
-                    TheCacheResults = LanguageConversionForImagePaths("System.String", "Unknown", "")
+                    CachedResult = LanguageConversionForImagePaths("System.String", "Unknown", "")
                 End If
             End If
         End SyncLock
 
-        If TheCacheResults = CStr("700") Then GoTo ItemDone
+        If CachedResult = CStr("700") Then GoTo ItemDone
 
-        If Not TheCacheResults = LanguageConversionForImagePaths("System.String", "Unknown", "") Then
-            If TheCacheResults = "1" Then
+        If Not CachedResult = LanguageConversionForImagePaths("System.String", "Unknown", "") Then
+            If CachedResult = "1" Then
                 Interlocked.Increment(SuspiciousCount)
             Else
                 Interlocked.Increment(ThreatCount)
             End If
-            If TheCacheResults > CType(1, Integer) Then
-                ThreatsArray.Add("Virus!*!" & LanguageConversionForImagePaths("System.String", "Remove", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheCacheResults, "Virus!*!" & LanguageConversionForImagePaths("System.String", "Remove", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheCacheResults)
+            If CachedResult > CType(1, Integer) Then
+                ThreatsArray.Add("Virus!*!" & LanguageConversionForImagePaths("System.String", "Remove", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & CachedResult, "Virus!*!" & LanguageConversionForImagePaths("System.String", "Remove", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & CachedResult)
             Else
-                ThreatsArray.Add(LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheCacheResults, LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & TheCacheResults)
+                ThreatsArray.Add(LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & CachedResult, LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & CachedResult)
             End If
             GoTo ItemDone
         End If
@@ -76,7 +76,7 @@ Partial Public Class Form1
         If ClientSocket.Connected Then
             Try
                 SW1 = New System.IO.StreamWriter(ClientSocket.GetStream())
-                SW1.WriteLine("SingleFileScan=" & TheBuildEntry)
+                SW1.WriteLine("SingleFileScan=" & FileHash)
                 SW1.Flush()
             Catch e As Exception
                 Try
@@ -84,7 +84,7 @@ Partial Public Class Form1
                     ClientSocket = New TcpClient
                     If Not ClientSocket.Connected Then ClientSocket.Connect(RandomServer, CType("7600", Integer))
                     SW1 = New System.IO.StreamWriter(ClientSocket.GetStream())
-                    SW1.WriteLine("SingleFileScan=" & TheBuildEntry)
+                    SW1.WriteLine("SingleFileScan=" & FileHash)
                     SW1.Flush()
                 Catch
                     GoTo ItemDone
@@ -125,7 +125,7 @@ Partial Public Class Form1
                         Try
                             ClientSocket2.Connect(RandomServer, CType("7600", Integer))
                             SW2 = New System.IO.StreamWriter(ClientSocket2.GetStream())
-                            SW2.WriteLine("SingleFileScanOnHand=" & FileNewName & Path.GetExtension(TheFileOriginal) & "!^!" & TheBuildEntry)
+                            SW2.WriteLine("SingleFileScanOnHand=" & FileNewName & Path.GetExtension(TheFileOriginal) & "!^!" & FileHash)
                             SW2.flush()
                         Catch
                             GoTo ItemDone
@@ -190,7 +190,7 @@ ItemDone:
         ClientSocket.Close()
         ClientSocket2.Close()
         TheData = Nothing
-        TheBuildEntry = Nothing
+        FileHash = Nothing
         ClientSocket2 = Nothing
         ClientSocket = Nothing
         FileNewName = Nothing
@@ -222,22 +222,22 @@ ItemDone:
         Try
 
             Dim uri As New System.Uri(url + "?filename=" & FileNameOnServer)
-            Dim source As String
+            Dim Boundary As String
 
             Dim byteArray As Byte()
 
-            source = "----------" & (System.DateTime.Now.Ticks.ToString("x"))
-            Dim reqStream As Net.HttpWebRequest = CType(Net.HttpWebRequest.Create(uri), Net.HttpWebRequest)
+            Boundary = "----------" & (System.DateTime.Now.Ticks.ToString("x"))
+            Dim UploadRequest As Net.HttpWebRequest = CType(Net.HttpWebRequest.Create(uri), Net.HttpWebRequest)
 
-            reqStream.ContentType = "multipart/form-data; boundary=" + source
-            reqStream.Method = "POST"
-            reqStream.KeepAlive = False
-            reqStream.Timeout = (1000 * 60) * 60
+            UploadRequest.ContentType = "multipart/form-data; boundary=" + Boundary
+            UploadRequest.Method = "POST"
+            UploadRequest.KeepAlive = False
+            UploadRequest.Timeout = (1000 * 60) * 60
 
             ' Build up the post message header
             Dim sb As New System.Text.StringBuilder()
             sb.Append("--")
-            sb.Append(source)
+            sb.Append(Boundary)
             sb.Append(ControlChars.CrLf)
             sb.Append("Content-Disposition: form-data; name=" + Chr(34))
             sb.Append(fileFormName)
@@ -260,15 +260,15 @@ ItemDone:
             ' ensuring the boundary appears on a line by itself
             Dim boundaryBytes As Byte() = _
                 System.Text.Encoding.ASCII.GetBytes(ControlChars.CrLf + "--" + _
-                source + ControlChars.CrLf)
+                Boundary + ControlChars.CrLf)
 
             Using fileStream As New System.IO.FileStream(FileToUpload, _
                     System.IO.FileMode.Open, System.IO.FileAccess.Read)
             Dim length As Long = bpostHeader.Length + fileStream.Length + _
                         boundaryBytes.Length
-            reqStream.ContentLength = length
+            UploadRequest.ContentLength = length
 
-            Using requestStream As System.IO.Stream = reqStream.GetRequestStream()
+            Using requestStream As System.IO.Stream = UploadRequest.GetRequestStream()
 
             ' Write out our post header 
             requestStream.Write(bpostHeader, 0, bpostHeader.Length)
@@ -301,7 +301,7 @@ ItemDone:
 
             requestStream.Write(boundaryBytes, 0, boundaryBytes.Length)
             End Using
-            Using responder As Net.WebResponse = reqStream.GetResponse()
+            Using responder As Net.WebResponse = UploadRequest.GetResponse()
             Dim s As Stream = responder.GetResponseStream()
             Dim sr As StreamReader = New StreamReader(s)
             sr.Close()

@@ -47,8 +47,8 @@ Partial Public Class Form1
         FirewallSwitch.Enabled = False
         Dim _FirewallService As ServiceController
         _FirewallService = New ServiceController("MpsSvc")
-        Dim MyOtherProcess As ServiceController
-        MyOtherProcess = New ServiceController("SharedAccess")
+        Dim SharedAccessService As ServiceController
+        SharedAccessService = New ServiceController("SharedAccess")
         ' The label and image change before the service call, so they show the requested state,
         ' not the service's actual status.
         If FirewallSwitchLabel.Text = "On" Then
@@ -64,8 +64,8 @@ Partial Public Class Form1
                     _FirewallService.Stop()
                 End If
             Else
-                If MyOtherProcess.Status = ServiceControllerStatus.Running Then
-                    MyOtherProcess.Stop()
+                If SharedAccessService.Status = ServiceControllerStatus.Running Then
+                    SharedAccessService.Stop()
                 End If
             End If
             ' This writes ControlSet001 directly and needs write access to HKLM. A Start value of
@@ -85,13 +85,13 @@ Partial Public Class Form1
                     _FirewallService.Start()
                 End If
             Else
-                If MyOtherProcess.Status = ServiceControllerStatus.Stopped Then
-                    MyOtherProcess.Start()
+                If SharedAccessService.Status = ServiceControllerStatus.Stopped Then
+                    SharedAccessService.Start()
                 End If
             End If
         End If
         _FirewallService.Dispose()
-        MyOtherProcess.Dispose()
+        SharedAccessService.Dispose()
         FirewallSwitch.Enabled = True
     End Sub
 #End Region

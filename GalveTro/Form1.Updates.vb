@@ -193,12 +193,12 @@ Partial Public Class Form1
             End If
 
             VerFile = New StreamReader(InstallDirIS & "Updates\ver.dat")
-            Dim VERCurrent() As String = Split(VerFile.ReadLine, ".")
+            Dim VerOnline() As String = Split(VerFile.ReadLine, ".")
             Dim VERInstalled() As String = Split(Application.ProductVersion, ".")
-            Dim VerCurrentNos As Integer = Val(VERInstalled(0)) + Val(VERInstalled(1)) + Val(VERInstalled(2)) + Val(VERInstalled(3))
-            Dim VEROnlineNos As Integer = Val(VERCurrent(0)) + Val(VERCurrent(1)) + Val(VERCurrent(2)) + Val(VERCurrent(3))
+            Dim VerInstalledSum As Integer = Val(VERInstalled(0)) + Val(VERInstalled(1)) + Val(VERInstalled(2)) + Val(VERInstalled(3))
+            Dim VerOnlineSum As Integer = Val(VerOnline(0)) + Val(VerOnline(1)) + Val(VerOnline(2)) + Val(VerOnline(3))
 
-            If VerCurrentNos <> VEROnlineNos OrElse Val(VERInstalled(0)) <> Val(VERCurrent(0)) OrElse Val(VERInstalled(1)) <> Val(VERCurrent(1)) OrElse Val(VERInstalled(2)) <> Val(VERCurrent(2)) OrElse Val(VERInstalled(3)) <> Val(VERCurrent(3)) Then
+            If VerInstalledSum <> VerOnlineSum OrElse Val(VERInstalled(0)) <> Val(VerOnline(0)) OrElse Val(VERInstalled(1)) <> Val(VerOnline(1)) OrElse Val(VERInstalled(2)) <> Val(VerOnline(2)) OrElse Val(VERInstalled(3)) <> Val(VerOnline(3)) Then
                 If WindowState = FormWindowState.Minimized Then
                     NotifierMain.BalloonTipIcon = ToolTipIcon.Info
                     NotifierMain.BalloonTipTitle = "MelleDor Security"
@@ -278,8 +278,8 @@ Partial Public Class Form1
                             WriteLog("Skipping update entry " & UpdateFile)
                         Else
                         Try
-                            Dim DidDownloadMainExe As Boolean = DownloadChunks(HomeUpdatesLocation & "/" & LCase(UpdateFile), UpdateStatus, InstallDirIS & "Updates\" & UpdateFile)
-                            If DidDownloadMainExe = False Then
+                            Dim DidDownloadFile As Boolean = DownloadChunks(HomeUpdatesLocation & "/" & LCase(UpdateFile), UpdateStatus, InstallDirIS & "Updates\" & UpdateFile)
+                            If DidDownloadFile = False Then
                                 Try : ServiceController.Start() : Catch : End Try
                                 GoTo UpdateFinished
                             End If

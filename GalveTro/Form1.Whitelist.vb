@@ -102,9 +102,9 @@ Partial Public Class Form1
 
     Private Sub WhitelistGrid_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles WhitelistGrid.DragDrop
         On Error Resume Next
-        Dim [Each] As String, TheFileList As Integer
-        Dim TheMD5 As String, HoldError As String
-        Dim DirCount As String, TheReg As System.IO.StreamWriter
+        Dim DroppedItem As String, DropIndex As Integer
+        Dim TheMD5 As String, ScanResult As String
+        Dim DroppedPath As String, BpaWriter As System.IO.StreamWriter
         Dim FileCount As Integer = 0
         Dim LoadedWL() As String
         CancelWhitelist = False
@@ -120,34 +120,34 @@ Partial Public Class Form1
         ' The drop is walked twice. This first pass only counts files so the progress bar gets a
         ' maximum, and the second pass hashes and stores them. Both passes must treat folders,
         ' shortcuts and files the same way or the bar total will not match the work.
-        For TheFileList = 0 To UBound(e.Data.GetData(DataFormats.FileDrop))
-            DirCount = CType(e.Data.GetData(DataFormats.FileDrop), Array).GetValue(TheFileList).ToString
-            If System.IO.Directory.Exists(DirCount) Then
-                CountFiles(DirCount & "\")
+        For DropIndex = 0 To UBound(e.Data.GetData(DataFormats.FileDrop))
+            DroppedPath = CType(e.Data.GetData(DataFormats.FileDrop), Array).GetValue(DropIndex).ToString
+            If System.IO.Directory.Exists(DroppedPath) Then
+                CountFiles(DroppedPath & "\")
                 FileCount = FileCount + TheInternalCount
                 TheInternalCount = 0
             End If
 
-            If System.IO.File.Exists(DirCount) Then
+            If System.IO.File.Exists(DroppedPath) Then
                 ' The shortcut test is a case-insensitive check of the last four characters of the
                 ' path.
-                If UCase(Microsoft.VisualBasic.Right(DirCount, 4)) = ".LNK" Then
-                    DirCount = GetTarget(DirCount)
-                    If Not (DirCount = "") And Not (DirCount = vbNullString) Then
+                If UCase(Microsoft.VisualBasic.Right(DroppedPath, 4)) = ".LNK" Then
+                    DroppedPath = GetTarget(DroppedPath)
+                    If Not (DroppedPath = "") And Not (DroppedPath = vbNullString) Then
 
                         ' A shortcut whose target starts with "\\" is treated as a folder path,
                         ' and a trailing backslash is added when missing.
-                        If Mid(DirCount, 1, 2) = "\\" Then
+                        If Mid(DroppedPath, 1, 2) = "\\" Then
                             'UNC file
-                            If Microsoft.VisualBasic.Right(DirCount, 1) = "\" Then
-                                CountFiles(DirCount)
+                            If Microsoft.VisualBasic.Right(DroppedPath, 1) = "\" Then
+                                CountFiles(DroppedPath)
                             Else
-                                CountFiles(DirCount & "\")
+                                CountFiles(DroppedPath & "\")
                             End If
                         Else
                             ' A shortcut to a local file makes its whole containing folder get
                             ' counted (and later searched recursively), not just the target file.
-                            CountFiles(System.IO.Path.GetDirectoryName(DirCount) & "\")
+                            CountFiles(System.IO.Path.GetDirectoryName(DroppedPath) & "\")
                         End If
 
                         FileCount = FileCount + TheInternalCount
@@ -170,33 +170,33 @@ Partial Public Class Form1
         WhitelistAddStatus.WhiteProgress.MaxValue = FileCount
 
         TempCollection.Clear()
-        For TheFileList = 0 To UBound(e.Data.GetData(DataFormats.FileDrop))
+        For DropIndex = 0 To UBound(e.Data.GetData(DataFormats.FileDrop))
 
-            [Each] = CType(e.Data.GetData(DataFormats.FileDrop), Array).GetValue(TheFileList).ToString
+            DroppedItem = CType(e.Data.GetData(DataFormats.FileDrop), Array).GetValue(DropIndex).ToString
 
-            If System.IO.Directory.Exists([Each]) Then
+            If System.IO.Directory.Exists(DroppedItem) Then
                 TheInternalCount = 0
-                SearchWhitelist([Each] & "\", LoadedWL)
+                SearchWhitelist(DroppedItem & "\", LoadedWL)
 
             End If
-            If System.IO.File.Exists([Each]) Then
-                If UCase(Microsoft.VisualBasic.Right([Each], 4)) = ".LNK" Then
-                    [Each] = GetTarget([Each])
-                    If Not ([Each] = "") And Not ([Each] = vbNullString) Then
-                        If Mid([Each], 1, 2) = "\\" Then
+            If System.IO.File.Exists(DroppedItem) Then
+                If UCase(Microsoft.VisualBasic.Right(DroppedItem, 4)) = ".LNK" Then
+                    DroppedItem = GetTarget(DroppedItem)
+                    If Not (DroppedItem = "") And Not (DroppedItem = vbNullString) Then
+                        If Mid(DroppedItem, 1, 2) = "\\" Then
                             'UNC file
-                            If Microsoft.VisualBasic.Right([Each], 1) = "\" Then
-                                SearchWhitelist([Each], LoadedWL)
+                            If Microsoft.VisualBasic.Right(DroppedItem, 1) = "\" Then
+                                SearchWhitelist(DroppedItem, LoadedWL)
                             Else
-                                SearchWhitelist([Each] & "\", LoadedWL)
+                                SearchWhitelist(DroppedItem & "\", LoadedWL)
                             End If
                         Else
-                            SearchWhitelist(System.IO.Path.GetDirectoryName([Each]) & "\", LoadedWL)
+                            SearchWhitelist(System.IO.Path.GetDirectoryName(DroppedItem) & "\", LoadedWL)
                         End If
                     End If
                 Else
                     WhitelistAddStatus.WhiteProgress.Value += 1
-                    TheMD5 = MD5_ver2.MD5File2([Each])
+                    TheMD5 = MD5_ver2.MD5File2(DroppedItem)
                     ' TempCollection is keyed by MD5, so identical content dropped more than once
                     ' in one drop is handled only once. It is cleared before and after each drop.
                     If Not (TempCollection.Contains(TheMD5)) Then
@@ -206,21 +206,21 @@ Partial Public Class Form1
                         ' Hashes already listed in bp_a.dat and empty hashes are skipped, so
                         ' existing rules are not written again.
                         If Array.IndexOf(LoadedWL, TheMD5) = -1 And Not (TheMD5 = "") And Not (TheMD5 = vbNullString) Then
-                            HoldError = String.Empty
+                            ScanResult = String.Empty
                             If WhitelistAddStatus.VirusScanEachFile.CheckState = CheckState.Checked Then
-                                HoldError = WhitelistScanFile.ScanSingleFile([Each], 60000, 5000000)
+                                ScanResult = WhitelistScanFile.ScanSingleFile(DroppedItem, 60000, 5000000)
                             End If
                             ' The file is accepted only when scanning is off or the scan result is
                             ' "Unknown", "700" or "0". Any other result keeps the file out of both
                             ' the grid and bp_a.dat.
-                            If HoldError = "Unknown" Or HoldError = "700" Or HoldError = "0" Or WhitelistAddStatus.VirusScanEachFile.CheckState = CheckState.Unchecked Then
-                                AddToWhitelistGrid.WriteToWhitelistGrid(System.IO.Path.GetFileName([Each]), [Each], TheMD5, False, LanguageConversionForImagePaths("System.String", "Allow", ""))
+                            If ScanResult = "Unknown" Or ScanResult = "700" Or ScanResult = "0" Or WhitelistAddStatus.VirusScanEachFile.CheckState = CheckState.Unchecked Then
+                                AddToWhitelistGrid.WriteToWhitelistGrid(System.IO.Path.GetFileName(DroppedItem), DroppedItem, TheMD5, False, LanguageConversionForImagePaths("System.String", "Allow", ""))
 
                                 ' Each accepted hash is appended as its own line. LoadWL splits
                                 ' the file into lines, so the one-hash-per-line format must stay.
-                                TheReg = New StreamWriter(InstallDirIS & "bp_a.dat", True)
-                                TheReg.WriteLine(TheMD5)
-                                TheReg.Close()
+                                BpaWriter = New StreamWriter(InstallDirIS & "bp_a.dat", True)
+                                BpaWriter.WriteLine(TheMD5)
+                                BpaWriter.Close()
                             End If
                         End If
                     End If
@@ -266,8 +266,8 @@ Partial Public Class Form1
         Dim aryDirectories As String()
 
         aryFiles = Directory.GetFiles(startDirectory, "*.*")
-        Dim HoldError As String = String.Empty
-        Dim TheReg As System.IO.StreamWriter
+        Dim ScanResult As String = String.Empty
+        Dim BpaWriter As System.IO.StreamWriter
         For Each strFile As String In aryFiles
 
             Try
@@ -277,14 +277,14 @@ Partial Public Class Form1
                     TempCollection.Add(SubMD5, SubMD5, , )
                     If Array.IndexOf(LoadedWL, SubMD5) = -1 And Not (SubMD5 = "") And Not (SubMD5 = vbNullString) Then
                         If WhitelistAddStatus.VirusScanEachFile.CheckState = CheckState.Checked Then
-                            HoldError = WhitelistScanFile.ScanSingleFile(strFile, 60000, 5000000)
+                            ScanResult = WhitelistScanFile.ScanSingleFile(strFile, 60000, 5000000)
                         End If
-                        If HoldError = "Unknown" Or HoldError = "700" Or HoldError = "0" Or WhitelistAddStatus.VirusScanEachFile.CheckState = CheckState.Unchecked Then
+                        If ScanResult = "Unknown" Or ScanResult = "700" Or ScanResult = "0" Or WhitelistAddStatus.VirusScanEachFile.CheckState = CheckState.Unchecked Then
                             AddToWhitelistGrid.WriteToWhitelistGrid(System.IO.Path.GetFileName(strFile), strFile, SubMD5, False, LanguageConversionForImagePaths("System.String", "Allow", ""))
 
-                            TheReg = New StreamWriter(InstallDirIS & "bp_a.dat", True)
-                            TheReg.WriteLine(SubMD5)
-                            TheReg.Close()
+                            BpaWriter = New StreamWriter(InstallDirIS & "bp_a.dat", True)
+                            BpaWriter.WriteLine(SubMD5)
+                            BpaWriter.Close()
                         End If
 
                     End If
