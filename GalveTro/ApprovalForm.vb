@@ -150,7 +150,7 @@ Public Class ApprovalForm
 
             Form1.AskInstallerCollection.Remove(1)
             Dim TheInstaller As String = arrInstallerParts(0)
-            Dim TheInstallerCom As String = arrInstallerParts(1)
+            Dim InstallerMD5 As String = arrInstallerParts(1)
             Dim info As New IO.FileInfo(TheInstaller)
             Dim TheSize As Integer = info.Length
 
@@ -174,7 +174,7 @@ Public Class ApprovalForm
             If Form1.TheCertResult <> "Good" Then
                 If TheSize < 3242880 Then
                     Dim LookupThread As Thread = New Thread(AddressOf LookupInstallItem)
-                    LookupThread.Name = TheInstallerCom + "!*!" + TheInstaller
+                    LookupThread.Name = InstallerMD5 + "!*!" + TheInstaller
                     LookupThread.Start()
                     Do While LookupThread.IsAlive = True
                         Application.DoEvents()
@@ -182,7 +182,7 @@ Public Class ApprovalForm
                     Loop
                 Else
                     Dim ValueOnlyThread As Thread = New Thread(AddressOf CheckItemOnly)
-                    ValueOnlyThread.Name = TheInstallerCom + "!*!" + TheInstaller
+                    ValueOnlyThread.Name = InstallerMD5 + "!*!" + TheInstaller
                     ValueOnlyThread.Start()
                     Do While ValueOnlyThread.IsAlive = True
                         Application.DoEvents()
@@ -207,9 +207,9 @@ Public Class ApprovalForm
 
             If InstallResult = "0" Then
                 Me.ApprovalGrid.SetCellImage(Me.ApprovalGrid.Rows.Count - 1, 4, My.Resources.safe)
-                AddToWhitelistGrid.WriteToWhitelistGrid(IO.Path.GetFileName(TheInstaller), TheInstaller, TheInstallerCom, True, CStr(Form1.LanguageConversionForImagePaths("System.String", "Allow", "")))
+                AddToWhitelistGrid.WriteToWhitelistGrid(IO.Path.GetFileName(TheInstaller), TheInstaller, InstallerMD5, True, CStr(Form1.LanguageConversionForImagePaths("System.String", "Allow", "")))
                 Dim objStreamWriter As StreamWriter = New StreamWriter(Form1.InstallDirIS + "bp_a.dat", True)
-                objStreamWriter.WriteLine(TheInstallerCom)
+                objStreamWriter.WriteLine(InstallerMD5)
                 objStreamWriter.Close()
                 Form1.MiddleManSend.SetText(Form1.TheIPCName + "|ReloadW")
                 Form1.MiddleManSend.SetText(Form1.TheIPCName + "|ReloadB")
@@ -217,9 +217,9 @@ Public Class ApprovalForm
 
             If InstallResult = "700" Then
                 Me.ApprovalGrid.SetCellImage(Me.ApprovalGrid.Rows.Count - 1, 4, My.Resources.safe)
-                AddToWhitelistGrid.WriteToWhitelistGrid(IO.Path.GetFileName(TheInstaller), TheInstaller, TheInstallerCom, True, CStr(Form1.LanguageConversionForImagePaths("System.String", "Allow", "")))
+                AddToWhitelistGrid.WriteToWhitelistGrid(IO.Path.GetFileName(TheInstaller), TheInstaller, InstallerMD5, True, CStr(Form1.LanguageConversionForImagePaths("System.String", "Allow", "")))
                 Dim objStreamWriter As StreamWriter = New StreamWriter(Form1.InstallDirIS + "bp_a.dat", True)
-                objStreamWriter.WriteLine(TheInstallerCom)
+                objStreamWriter.WriteLine(InstallerMD5)
                 objStreamWriter.Close()
                 Form1.MiddleManSend.SetText(Form1.TheIPCName + "|ReloadW")
                 Form1.MiddleManSend.SetText(Form1.TheIPCName + "|ReloadB")
@@ -454,8 +454,8 @@ Public Class ApprovalForm
         TryOtherThread.Start()
 
         Dim arrInstallerParts() As String = Split(System.Threading.Thread.CurrentThread.Name, "!*!")
-        Dim TheFile As String = arrInstallerParts(0)
-        Dim TheIPC As String = arrInstallerParts(1)
+        Dim FileMD5 As String = arrInstallerParts(0)
+        Dim InstallerPath As String = arrInstallerParts(1)
 
         Do While TryOtherThread.IsAlive = True
             Application.DoEvents()
@@ -494,7 +494,7 @@ Public Class ApprovalForm
         If tcpclient2.Connected = True Then
             Try
                 objStreamWriter = New StreamWriter(tcpclient2.GetStream)
-                objStreamWriter.WriteLine("SingleFileScan=" + TheFile)
+                objStreamWriter.WriteLine("SingleFileScan=" + FileMD5)
                 objStreamWriter.Flush()
             Catch
                 Try
@@ -503,7 +503,7 @@ Public Class ApprovalForm
                         tcpclient2.Connect(aIP, "7600")
                     End If
                     objStreamWriter = New StreamWriter(tcpclient2.GetStream)
-                    objStreamWriter.WriteLine("SingleFileScan=" + TheFile)
+                    objStreamWriter.WriteLine("SingleFileScan=" + FileMD5)
                     objStreamWriter.Flush()
                 Catch
                 End Try
@@ -527,7 +527,7 @@ Public Class ApprovalForm
         tcpclient2.Close()
         tcpclient.Close()
 
-        TheFile = Nothing
+        FileMD5 = Nothing
         tcpclient = Nothing
         tcpclient2 = Nothing
         aIP = Nothing
@@ -546,8 +546,8 @@ Public Class ApprovalForm
         TryOtherThread.Start()
 
         Dim arrInstallerParts() As String = Split(System.Threading.Thread.CurrentThread.Name, "!*!")
-        Dim TheFile As String = arrInstallerParts(0)
-        Dim TheIPC As String = arrInstallerParts(1)
+        Dim FileMD5 As String = arrInstallerParts(0)
+        Dim InstallerPath As String = arrInstallerParts(1)
 
         Do While TryOtherThread.IsAlive = True
             Application.DoEvents()
@@ -592,7 +592,7 @@ Public Class ApprovalForm
         If tcpclient2.Connected = True Then
             Try
                 objStreamWriter = New StreamWriter(tcpclient2.GetStream)
-                objStreamWriter.WriteLine("SingleFileScan=" + TheFile)
+                objStreamWriter.WriteLine("SingleFileScan=" + FileMD5)
                 objStreamWriter.Flush()
             Catch
                 Try
@@ -601,7 +601,7 @@ Public Class ApprovalForm
                         tcpclient2.Connect(aIP, "7600")
                     End If
                     objStreamWriter = New StreamWriter(tcpclient2.GetStream)
-                    objStreamWriter.WriteLine("SingleFileScan=" + TheFile)
+                    objStreamWriter.WriteLine("SingleFileScan=" + FileMD5)
                     objStreamWriter.Flush()
                 Catch
                 End Try
@@ -616,7 +616,7 @@ Public Class ApprovalForm
                     If objStreamReader2 = "SendFile" Then
                         Try
                             LookupGUID = CStr(GetRandomNumber()) + aPort
-                            If UploadFileEx(TheIPC, "http://" + aIP + ":7601/newuppoint.aspx", "file", LookupGUID + IO.Path.GetExtension(TheIPC)) = False Then
+                            If UploadFileEx(InstallerPath, "http://" + aIP + ":7601/newuppoint.aspx", "file", LookupGUID + IO.Path.GetExtension(InstallerPath)) = False Then
                                 Exit Do
                             End If
                         Catch
@@ -627,7 +627,7 @@ Public Class ApprovalForm
                             tcpclient.Connect(aIP, "7600")
 
                             objStreamWriter2 = New StreamWriter(tcpclient.GetStream)
-                            objStreamWriter2.WriteLine("SingleFileScanOnHand=" + LookupGUID + IO.Path.GetExtension(TheIPC) + "!^!" + TheFile)
+                            objStreamWriter2.WriteLine("SingleFileScanOnHand=" + LookupGUID + IO.Path.GetExtension(InstallerPath) + "!^!" + FileMD5)
                             objStreamWriter2.flush()
 
                         Catch
@@ -658,7 +658,7 @@ Public Class ApprovalForm
         tcpclient2.Close()
         tcpclient.Close()
 
-        TheFile = Nothing
+        FileMD5 = Nothing
         tcpclient = Nothing
         tcpclient2 = Nothing
         LookupGUID = Nothing

@@ -75,13 +75,13 @@ Module IsPassEnabled
     Public Function IsPassGood(ByVal Password) As Boolean
 
         'Find Stored Password In MACHINE Level Registry
-        Dim TheMainPassHashed As String
+        Dim StoredPasswordEncrypted As String
         Dim OurRegKey As RegistryKey
         OurRegKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\MelleDor Security\MelleDor Personal", False)
-        TheMainPassHashed = OurRegKey.GetValue("String", "n00b", RegistryValueOptions.DoNotExpandEnvironmentNames)
+        StoredPasswordEncrypted = OurRegKey.GetValue("String", "n00b", RegistryValueOptions.DoNotExpandEnvironmentNames)
         OurRegKey.Close()
 
-        If EncDecMOD.Decrypt(TheMainPassHashed, "ENCRYPTION_KEY_PLACEHOLDER") = Password Then
+        If EncDecMOD.Decrypt(StoredPasswordEncrypted, "ENCRYPTION_KEY_PLACEHOLDER") = Password Then
             IsPassGood = True
         Else
             IsPassGood = False

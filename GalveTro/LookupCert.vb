@@ -20,24 +20,24 @@ Module LookupCert
         ScanGateways.Add("pluto.scan-gateway.example", "pluto.scan-gateway.example")
 
         'init vars
-        Dim TheFileToHash As String = System.Threading.Thread.CurrentThread.Name
+        Dim FileToCheck As String = System.Threading.Thread.CurrentThread.Name
 
-        If File.Exists(TheFileToHash) = False Then
+        If File.Exists(FileToCheck) = False Then
             Form1.TheCertResult = "NotFound"
             Exit Sub
         End If
 
-        Dim Certs As String = VerifySigner(TheFileToHash)
+        Dim Certs As String = VerifySigner(FileToCheck)
 
         If Certs = "Unknown!*!Unknown" Then
             Form1.TheCertResult = "NotFound"
             Exit Sub
         End If
 
-        Dim splitty As String() = Split(Certs, "!*!")
+        Dim CertParts As String() = Split(Certs, "!*!")
 
-        Dim Subject As String = splitty(0)
-        Dim Issuer As String = splitty(1)
+        Dim Subject As String = CertParts(0)
+        Dim Issuer As String = CertParts(1)
 
         If Subject = "" Or Subject = Nothing Then
             Form1.TheCertResult = "NotFound"
@@ -55,8 +55,8 @@ Module LookupCert
 
         ' We create a new TcpClient
         Dim client As New TcpClient
-        Dim TheClient2 As New TcpClient
-        Dim ForMailServer As String
+        Dim GatewayClient As New TcpClient
+        Dim Gateway As String
         Dim RandomizedServer2 As String
         Dim writer1 As Object
         Dim writer2 As Object
@@ -65,19 +65,19 @@ Module LookupCert
         Dim messaged As Object
         Dim messaged2 As Object
 
-        ForMailServer = GetRandomServer()
+        Gateway = GetRandomServer()
 
-        If TheClient2.Connected = False Then
+        If GatewayClient.Connected = False Then
             Try
-                'Try Connecting To One The Mail Servers
-                TheClient2.Connect(ForMailServer, "7600")
+                'Try Connecting To One Of The Gateways
+                GatewayClient.Connect(Gateway, "7600")
             Catch
                 'If Cant Connect, This Means Server Is Down. Remove It
                 'Remove Server From Choosen Collection
-                If ForMailServer <> "pluto.scan-gateway.example" Then
+                If Gateway <> "pluto.scan-gateway.example" Then
                     Try
-                        If ScanUsing.Contains(ForMailServer) = True Then
-                            ScanUsing.Remove(ForMailServer)
+                        If ScanUsing.Contains(Gateway) = True Then
+                            ScanUsing.Remove(Gateway)
                         End If
                     Catch
                     End Try
@@ -85,20 +85,20 @@ Module LookupCert
             End Try
         End If
 
-        If TheClient2.Connected Then
+        If GatewayClient.Connected Then
 
             Try
-                writer1 = New StreamWriter(TheClient2.GetStream())
+                writer1 = New StreamWriter(GatewayClient.GetStream())
                 writer1.WriteLine("CertScan=" & Subject & "!*!" & Issuer)
                 writer1.Flush()
             Catch
                 Try
-                    TheClient2.Close()
-                    TheClient2 = New TcpClient
-                    If TheClient2.Connected = False Then
-                        TheClient2.Connect(ForMailServer, "7600")
+                    GatewayClient.Close()
+                    GatewayClient = New TcpClient
+                    If GatewayClient.Connected = False Then
+                        GatewayClient.Connect(Gateway, "7600")
                     End If
-                    writer1 = New StreamWriter(TheClient2.GetStream())
+                    writer1 = New StreamWriter(GatewayClient.GetStream())
                     writer1.WriteLine("CertScan=" & Subject & "!*!" & Issuer)
                     writer1.Flush()
                 Catch
@@ -106,29 +106,29 @@ Module LookupCert
             End Try
 
 
-MyLoop:
+WaitForReply:
             Application.DoEvents()
             Thread.Sleep(3)
 
-            If TheClient2.Connected AndAlso Not TheClient2.Available = "0" Then
-                read = New StreamReader(TheClient2.GetStream())
+            If GatewayClient.Connected AndAlso Not GatewayClient.Available = "0" Then
+                read = New StreamReader(GatewayClient.GetStream())
                 messaged = read.ReadLine()
 
                 Form1.TheCertResult = messaged
 
-            ElseIf TheClient2.Connected Then
-                GoTo MyLoop
+            ElseIf GatewayClient.Connected Then
+                GoTo WaitForReply
             End If
 
         End If
 
         'Close Connection And Dispose Of Objects
-        TheClient2.Close()
+        GatewayClient.Close()
         client.Close()
         client = Nothing
-        TheClient2 = Nothing
+        GatewayClient = Nothing
         RandomizedServer2 = Nothing
-        ForMailServer = Nothing
+        Gateway = Nothing
         writer1 = Nothing
         writer2 = Nothing
         read = Nothing

@@ -26,20 +26,20 @@ Module MD5_ver2
                 TheInStream.Close()
                 Dim hash As Byte() = MyCrypto.Hash
                 Dim str As New StringBuilder
-                Dim hashquart As Byte
+                Dim HashByte As Byte
 
-                For Each hashquart In hash
+                For Each HashByte In hash
                     ' X1 gives at least one hex digit per byte, so 0x0A becomes "A" and 0xAB
                     ' becomes "AB". The result can be shorter than 32 characters, and stored
                     ' hashes must be built the same way to compare equal.
-                    str.Append(String.Format("{0:X1}", hashquart))
+                    str.Append(String.Format("{0:X1}", HashByte))
                     Application.DoEvents()
-                Next hashquart
+                Next HashByte
                 ' Release all the resources used by the cryptographic service provider.
                 MyCrypto = Nothing
                 TheInStream = Nothing
                 hash = Nothing
-                hashquart = Nothing
+                HashByte = Nothing
 
                 Return str.ToString
 

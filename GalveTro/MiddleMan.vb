@@ -214,8 +214,8 @@ Public Class MiddleMan
         End If
 
         'Interprocess Comm
-        Dim Theemd5 As String
-        Dim TheemdSha As String
+        Dim FileMD5 As String
+        Dim MappedFileMD5 As String
         If Mid(value, 1, 9) = "NeedHash=" Then
 
             value = Replace(value, "NeedHash=", Nothing)
@@ -224,10 +224,10 @@ Public Class MiddleMan
             If File.Exists(value) Then
 
                 If Mid(value, 1, 1) = "\" Then
-                    Theemd5 = MD5_ver2.MD5File2(value)
+                    FileMD5 = MD5_ver2.MD5File2(value)
 
                     Form1.MiddleManSend.SetText(Form1.TheIPCName & "|TheHashBack=" & _
-                                                value & "!*!" & Theemd5 & "!*!" & Theemd5)
+                                                value & "!*!" & FileMD5 & "!*!" & FileMD5)
 
                 Else
 
@@ -238,10 +238,10 @@ Public Class MiddleMan
                         value = Replace(value, Mid(value, 1, 2), AfterUnc)
                     End If
 
-                    TheemdSha = MD5_ver2.MD5File2(value)
+                    MappedFileMD5 = MD5_ver2.MD5File2(value)
 
                     Form1.MiddleManSend.SetText(Form1.TheIPCName & "|TheHashBack=" & _
-                                                value & "!*!" & TheemdSha & "!*!" & TheemdSha)
+                                                value & "!*!" & MappedFileMD5 & "!*!" & MappedFileMD5)
 
                 End If
 

@@ -160,7 +160,7 @@ Public Class ScanScheduler
         Catch
         End Try
 
-        Dim reg As New IniFile(Application.StartupPath & "\Settings.ini")
+        Dim SettingsIni As New IniFile(Application.StartupPath & "\Settings.ini")
 
         Try
             ' Complete Scan and Tuesday are the selection until the stored values below are
@@ -170,7 +170,7 @@ Public Class ScanScheduler
 
             ' Any Enabled value other than "False" or "True" matches neither test. The checkbox
             ' and controls then keep their designer state.
-            If reg.GetString("Schedule", "Enabled", "False") = "False" Then
+            If SettingsIni.GetString("Schedule", "Enabled", "False") = "False" Then
                 ScheduleEnabled.CheckState = CheckState.Unchecked
                 TheScanBox.Enabled = False
                 TheTimeBox.Enabled = False
@@ -178,7 +178,7 @@ Public Class ScanScheduler
                 TheDateBox.Enabled = False
                 RemoveThreats.Enabled = False
             End If
-            If reg.GetString("Schedule", "Enabled", "False") = "True" Then
+            If SettingsIni.GetString("Schedule", "Enabled", "False") = "True" Then
                 ScheduleEnabled.CheckState = CheckState.Checked
                 TheScanBox.Enabled = True
                 TheTimeBox.Enabled = True
@@ -190,17 +190,17 @@ Public Class ScanScheduler
         End Try
 
         Try
-            TheScanBox.Text = Form1.LanguageConversionForImagePaths("System.String", CType(reg.GetString("Schedule", "Type", "Quick Scan"), String), "")
+            TheScanBox.Text = Form1.LanguageConversionForImagePaths("System.String", CType(SettingsIni.GetString("Schedule", "Type", "Quick Scan"), String), "")
             ' The default time is "1 AM" when Language is empty or "es-ES". Otherwise it is "04:00".
             If Form1.Language = "" Or Form1.Language = "es-ES" Then
-                TheTimeBox.Text = reg.GetString("Schedule", "Time", "1 AM")
+                TheTimeBox.Text = SettingsIni.GetString("Schedule", "Time", "1 AM")
             Else
-                TheTimeBox.Text = reg.GetString("Schedule", "Time", "04:00")
+                TheTimeBox.Text = SettingsIni.GetString("Schedule", "Time", "04:00")
             End If
-            TheRepeatBox.Text = Form1.LanguageConversionForImagePaths("System.String", CType(reg.GetString("Schedule", "Repeat", "Weekly"), String), "")
-            TheDateBox.Text = Form1.LanguageConversionForImagePaths("System.String", CType(reg.GetString("Schedule", "Date", ""), String), "")
+            TheRepeatBox.Text = Form1.LanguageConversionForImagePaths("System.String", CType(SettingsIni.GetString("Schedule", "Repeat", "Weekly"), String), "")
+            TheDateBox.Text = Form1.LanguageConversionForImagePaths("System.String", CType(SettingsIni.GetString("Schedule", "Date", ""), String), "")
             ' Remove holds a CheckState number, as written by OKSchedule_Click.
-            RemoveThreats.CheckState = CType(reg.GetString("Schedule", "Remove", CType(True, String)), CheckState)
+            RemoveThreats.CheckState = CType(SettingsIni.GetString("Schedule", "Remove", CType(True, String)), CheckState)
         Catch
         End Try
     End Sub
@@ -253,7 +253,7 @@ Public Class ScanScheduler
     Private Sub ScheduleEnabled_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles ScheduleEnabled.MouseUp
         On Error Resume Next
         ' The settings file is opened afresh for each write, so no handle is held between events.
-        Dim reg As New IniFile(Application.StartupPath & "\Settings.ini")
+        Dim SettingsIni As New IniFile(Application.StartupPath & "\Settings.ini")
 
         If ScheduleEnabled.CheckState = CheckState.Checked Then
             TheScanBox.Enabled = True
@@ -263,14 +263,14 @@ Public Class ScanScheduler
             RemoveThreats.Enabled = True
             ' The Enabled setting is written as soon as the box is clicked, not on OK. Closing
             ' with Cancel leaves it saved.
-            reg.WriteString("Schedule", "Enabled", "True")
+            SettingsIni.WriteString("Schedule", "Enabled", "True")
         Else
             TheScanBox.Enabled = False
             TheTimeBox.Enabled = False
             TheRepeatBox.Enabled = False
             TheDateBox.Enabled = False
             RemoveThreats.Enabled = False
-            reg.WriteString("Schedule", "Enabled", "False")
+            SettingsIni.WriteString("Schedule", "Enabled", "False")
         End If
 
         ' This runs after the block above so that the Daily rule overrides the day box being
@@ -283,7 +283,7 @@ Public Class ScanScheduler
                 TheDateBox.Enabled = True
             End If
         End If
-        reg = Nothing
+        SettingsIni = Nothing
     End Sub
 
     Private Sub TheRepeatBox_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TheRepeatBox.SelectedIndexChanged
@@ -299,7 +299,7 @@ Public Class ScanScheduler
 
     Private Sub OKSchedule_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKSchedule.Click
         On Error Resume Next
-        Dim reg As New IniFile(Application.StartupPath & "\Settings.ini")
+        Dim SettingsIni As New IniFile(Application.StartupPath & "\Settings.ini")
 
         ' These seven items are appended after the seven already loaded. The selected index does
         ' not move, so indexes 0 to 6 below still mean Monday to Sunday.
@@ -315,60 +315,60 @@ Public Class ScanScheduler
         ' display language. A load translates them back. If nothing is selected (index -1), no
         ' value is written and the old one stays.
         If TheDateBox.SelectedIndex = 0 Then
-            reg.WriteString("Schedule", "Date", "Monday")
+            SettingsIni.WriteString("Schedule", "Date", "Monday")
         End If
         If TheDateBox.SelectedIndex = 1 Then
-            reg.WriteString("Schedule", "Date", "Tuesday")
+            SettingsIni.WriteString("Schedule", "Date", "Tuesday")
         End If
         If TheDateBox.SelectedIndex = 2 Then
-            reg.WriteString("Schedule", "Date", "Wednesday")
+            SettingsIni.WriteString("Schedule", "Date", "Wednesday")
         End If
         If TheDateBox.SelectedIndex = 3 Then
-            reg.WriteString("Schedule", "Date", "Thursday")
+            SettingsIni.WriteString("Schedule", "Date", "Thursday")
         End If
         If TheDateBox.SelectedIndex = 4 Then
-            reg.WriteString("Schedule", "Date", "Friday")
+            SettingsIni.WriteString("Schedule", "Date", "Friday")
         End If
         If TheDateBox.SelectedIndex = 5 Then
-            reg.WriteString("Schedule", "Date", "Saturday")
+            SettingsIni.WriteString("Schedule", "Date", "Saturday")
         End If
         If TheDateBox.SelectedIndex = 6 Then
-            reg.WriteString("Schedule", "Date", "Sunday")
+            SettingsIni.WriteString("Schedule", "Date", "Sunday")
         End If
 
         ' These indexes follow the order in PopulateTimeIntervalBox. The scan-type indexes below
         ' follow PopulateScanTypeBox. Reordering either list changes what gets saved.
         If TheRepeatBox.SelectedIndex = 0 Then
-            reg.WriteString("Schedule", "Repeat", "Daily")
+            SettingsIni.WriteString("Schedule", "Repeat", "Daily")
         End If
         If TheRepeatBox.SelectedIndex = 1 Then
-            reg.WriteString("Schedule", "Repeat", "Weekly")
+            SettingsIni.WriteString("Schedule", "Repeat", "Weekly")
         End If
         If TheRepeatBox.SelectedIndex = 2 Then
-            reg.WriteString("Schedule", "Repeat", "Monthly")
+            SettingsIni.WriteString("Schedule", "Repeat", "Monthly")
         End If
 
         If TheScanBox.SelectedIndex = 0 Then
-            reg.WriteString("Schedule", "Type", "Quick Scan")
+            SettingsIni.WriteString("Schedule", "Type", "Quick Scan")
         End If
         If TheScanBox.SelectedIndex = 1 Then
-            reg.WriteString("Schedule", "Type", "Complete Scan")
+            SettingsIni.WriteString("Schedule", "Type", "Complete Scan")
         End If
 
         ' Time is saved as its display text, 12-hour or 24-hour depending on which list
         ' PopulateTimesBox built.
-        reg.WriteString("Schedule", "Time", TheTimeBox.Text)
+        SettingsIni.WriteString("Schedule", "Time", TheTimeBox.Text)
         ' A CheckState cast to String gives its number, such as "1" for Checked. This is the form
         ' the load casts back to CheckState.
-        reg.WriteString("Schedule", "Remove", CType(RemoveThreats.CheckState, String))
+        SettingsIni.WriteString("Schedule", "Remove", CType(RemoveThreats.CheckState, String))
 
 
         Form1.SaveAllSettings()
 
         ' Repeat is read back from the file and translated. For example, Repeat "Weekly" and Time
         ' "1 AM" make the summary cell show the translated "Weekly", then " 1 AM".
-        Dim trunning As String = CType(Form1.LanguageConversionForImagePaths("System.String", reg.GetString("Schedule", "Repeat", ""), ""), String)
-        Dim ttime As String = CType(reg.GetString("Schedule", "Time", ""), String)
+        Dim trunning As String = CType(Form1.LanguageConversionForImagePaths("System.String", SettingsIni.GetString("Schedule", "Repeat", ""), ""), String)
+        Dim ttime As String = CType(SettingsIni.GetString("Schedule", "Time", ""), String)
 
         'next line says Repeat combined with time not as language codes stored with timevalues
         If Not trunning = "" And Not ttime = "" Then
@@ -376,7 +376,7 @@ Public Class ScanScheduler
         Else
             ' If either value is empty, the cell shows the translated Scanning/Scheduled value
             ' instead.
-            Form1.SetupGrid(5, 1) = Form1.LanguageConversionForImagePaths("System.String", reg.GetString("Scanning", "Scheduled", ""), "")
+            Form1.SetupGrid(5, 1) = Form1.LanguageConversionForImagePaths("System.String", SettingsIni.GetString("Scanning", "Scheduled", ""), "")
         End If
 
 

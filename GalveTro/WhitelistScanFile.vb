@@ -34,23 +34,23 @@ Module WhitelistScanFile
         End If
         fileI = Nothing
 
-        Dim ThreadSngleFileScan As New Threading.Thread(AddressOf CheckSingleFile)
-        Dim Timer1 As New Stopwatch
-        ThreadSngleFileScan.Name = TheFullPathFile
-        ThreadSngleFileScan.Start()
-        Timer1.Start()
-        While ThreadSngleFileScan.IsAlive
+        Dim ScanThread As New Threading.Thread(AddressOf CheckSingleFile)
+        Dim ScanTime As New Stopwatch
+        ScanThread.Name = TheFullPathFile
+        ScanThread.Start()
+        ScanTime.Start()
+        While ScanThread.IsAlive
             Threading.Thread.Sleep(3)
             Application.DoEvents()
-            If Timer1.ElapsedMilliseconds > TimeoutMS Then
+            If ScanTime.ElapsedMilliseconds > TimeoutMS Then
                 Return "Unknown"
             End If
             If Form1.CancelWhitelist = True Then Exit While
         End While
 
-        ThreadSngleFileScan = Nothing
-        Timer1.Stop()
-        Timer1 = Nothing
+        ScanThread = Nothing
+        ScanTime.Stop()
+        ScanTime = Nothing
 
         Return ThreatResultStr
     End Function
@@ -476,10 +476,10 @@ EndFunction:
     Public Function GetRandomServer() As String
         On Error Resume Next
         Static Generator As System.Random = New System.Random(Now.Millisecond)
-        Dim LastScanServerCount As Integer
-        LastScanServerCount = Generator.Next(1, ScanUsing.Count + 1)
+        Dim ServerIndex As Integer
+        ServerIndex = Generator.Next(1, ScanUsing.Count + 1)
 
-        Return ScanUsing.Item(LastScanServerCount)
+        Return ScanUsing.Item(ServerIndex)
 
     End Function
 
@@ -542,15 +542,15 @@ EndFunction:
             Dim readbytes() As Byte = New Byte(CUInt(Math.Min(4096, CInt(fs.Length))) - 1) {}
 
             Dim byteDone As Integer = 0
-            Dim writeCount As Integer = 0
+            Dim BytesRead As Integer = 0
 
-            writeCount = fs.Read(readbytes, 0, readbytes.Length)
+            BytesRead = fs.Read(readbytes, 0, readbytes.Length)
 
-            Do While writeCount > 0
+            Do While BytesRead > 0
                 If Form1.StopScan = True Then Exit Do
-                byteDone += writeCount
-                requestStream.Write(readbytes, 0, writeCount)
-                writeCount = fs.Read(readbytes, 0, readbytes.Length)
+                byteDone += BytesRead
+                requestStream.Write(readbytes, 0, BytesRead)
+                BytesRead = fs.Read(readbytes, 0, readbytes.Length)
             Loop
             requestStream.Write(bfLineEnd, 0, bfLineEnd.Length)
             Dim httpWebResponse As WebResponse = request.GetResponse()
