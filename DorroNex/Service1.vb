@@ -210,9 +210,9 @@ Public Class Service1
         End If
         UpdateServicePrivs()
         ChangeDCOMPerms()
-        Dim Derp As String = Nothing
+        Dim SystemDrive As String = Nothing
         Dim WinDir As String = Environment.GetEnvironmentVariable("WINDIR")
-        Derp = Mid(WinDir, 1, 2)
+        SystemDrive = Mid(WinDir, 1, 2)
         SetAcl(Mid(InstallDirIS, 1, Len(InstallDirIS) - 1))
         SetAcl(InstallDirIS & "\Updates")
         SetAcl(InstallDirIS & "Quarantine")
@@ -230,16 +230,16 @@ Public Class Service1
         Dim BLReader As StreamReader
         Dim TEMPStrBX As String
         Dim BEXReader As StreamReader
-        If Directory.Exists(Derp & "\" & ProgramFilesVar & " (x86)\") Then
+        If Directory.Exists(SystemDrive & "\" & ProgramFilesVar & " (x86)\") Then
             Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\Run", True).DeleteValue("MelleDor Personal Edition")
             strRegistryKey = "SOFTWARE\Wow6432Node\Microsoft\Windows\CurrentVersion\Run"
             regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strRegistryKey, True)
-            regKey.SetValue("MelleDor Personal Edition", """" & Derp & "\" & ProgramFilesVar & " (x86)\MelleDor Security\MelleDor Personal\melledor.exe""")
+            regKey.SetValue("MelleDor Personal Edition", """" & SystemDrive & "\" & ProgramFilesVar & " (x86)\MelleDor Security\MelleDor Personal\melledor.exe""")
             regKey.Close()
         Else
             strRegistryKey = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
             regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(strRegistryKey, True)
-            regKey.SetValue("MelleDor Personal Edition", """" & Derp & "\" & ProgramFilesVar & "\MelleDor Security\MelleDor Personal\melledor.exe""")
+            regKey.SetValue("MelleDor Personal Edition", """" & SystemDrive & "\" & ProgramFilesVar & "\MelleDor Security\MelleDor Personal\melledor.exe""")
             regKey.Close()
         End If
         SetupIPCSender()
@@ -338,7 +338,7 @@ Public Class Service1
             Case 64
                 IsInjected = Inject64()
             Case Else
-                IsInjected = InjectLibraryA(&HFFFFFFED, "bp_in.dll", 20000)
+                IsInjected = InjectLibraryA(ALL_SESSIONS, "bp_in.dll", 20000)
         End Select
 
         SendMessage(TheIPCPipe, "IsInjected=" & IsInjected)
@@ -491,10 +491,10 @@ Public Class Service1
         End Try
 
         Try
-            Dim Derp As String
+            Dim SystemDrive As String
             Dim WinDir As String = Environment.GetEnvironmentVariable("WINDIR")
-            Derp = Mid(WinDir, 1, 2)
-            If Directory.Exists(Derp & "\" & ProgramFilesVar & " (x86)\") Then
+            SystemDrive = Mid(WinDir, 1, 2)
+            If Directory.Exists(SystemDrive & "\" & ProgramFilesVar & " (x86)\") Then
                 Dim rkApp As RegistryKey = Registry.ClassesRoot
                 Dim rkReg As RegistryKey
 
@@ -727,11 +727,11 @@ Public Class Service1
         Dim TheCurrentDescription As String
         Dim ParentProcs As String
         Dim LearnedProcsNameCollection As Collection
-        Dim TheLeanedProcColl As Collection
+        Dim LearnedHashes As Collection
         Dim ListAppsPath As String
         Dim TheReg2 As Collection
         Dim IsHiddenOS As Boolean
-        Dim ModulesCut As String()
+        Dim RequestFields As String()
         Dim IPCName As String
         Dim TheCMD As String
         Dim ParentProcsName As String
@@ -743,28 +743,28 @@ Public Class Service1
         Dim TheFullDescription As String = ""
         TheCurrentDescription = ""
         ParentProcs = ""
-        Dim Server As String = ""
+        Dim ReportedHash As String = ""
         IsHiddenOS = False
         Dim PathOFName As String
         Dim SessionId As String = ""
         ListAppsPath = Nothing
         TheReg2 = Nothing
         CheckForDelay = False
-        ModulesCut = Split(System.Threading.Thread.CurrentThread.Name, "!*!")
-        PathOFName = UCase(ModulesCut(1))
-        ParentProcsName = ModulesCut(0)
-        IPCName = ModulesCut(2)
+        RequestFields = Split(System.Threading.Thread.CurrentThread.Name, "!*!")
+        PathOFName = UCase(RequestFields(1))
+        ParentProcsName = RequestFields(0)
+        IPCName = RequestFields(2)
         PathOFName = LTrim(RTrim(Replace(PathOFName, """", Nothing)))
-        If UBound(ModulesCut) > 6 Then
-            SpecialThread = ModulesCut(7).ToString
+        If UBound(RequestFields) > 6 Then
+            SpecialThread = RequestFields(7).ToString
         Else
             SpecialThread = "0"
         End If
 
-        If UBound(ModulesCut) > 5 Then
-            SessionId = ModulesCut(6).ToString
+        If UBound(RequestFields) > 5 Then
+            SessionId = RequestFields(6).ToString
         End If
-        TheCMD = ModulesCut(3)
+        TheCMD = RequestFields(3)
         PathOFName = RTrim(LTrim(Replace(UCase(PathOFName), """", Nothing)))
         If File.Exists(PathOFName) = False Then
             PathOFName = FixWide(PathOFName)
@@ -772,14 +772,14 @@ Public Class Service1
         End If
         If File.Exists(PathOFName) = False Then
             PathOFName = ReadToCharFromLeftUNTILPATH(PathOFName)
-            CommandLine = LTrim(RTrim(Replace(RTrim(LTrim(Replace(UCase(ModulesCut(1)), """", Nothing))), PathOFName, Nothing)))
+            CommandLine = LTrim(RTrim(Replace(RTrim(LTrim(Replace(UCase(RequestFields(1)), """", Nothing))), PathOFName, Nothing)))
         Else
-            CommandLine = ModulesCut(4).ToString
+            CommandLine = RequestFields(4).ToString
         End If
 
         Dim SystemRootDir As String = Environment.GetEnvironmentVariable("systemroot")
         If PathOFName = Nothing Then
-            PathOFName = ModulesCut(0)
+            PathOFName = RequestFields(0)
         End If
 
         PathOFName = RTrim(LTrim(UCase(PathOFName)))
@@ -812,7 +812,6 @@ Public Class Service1
         Dim WhatToCut As String
         Dim CutByApos() As String
         Dim TempMD5Cut As String()
-        Dim CurrentProcess As Process
         Dim Procs As Process()
         Dim Proc As Process
         Dim ListAppsPath2 As String
@@ -845,7 +844,7 @@ Public Class Service1
 
                                 BlockedProcsNum = BlockedProcsNum + 1
 
-                                SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & UCase(WhatToCut) & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & "VulnAttack" & vbCrLf & Server)
+                                SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & UCase(WhatToCut) & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & "VulnAttack" & vbCrLf & ReportedHash)
                                 If IsHiddenOS = True Then
                                     SetAttribHiddenSystem(PathOFName)
                                 End If
@@ -877,7 +876,7 @@ Public Class Service1
                                 End Select
                                 BlockedProcsNum = BlockedProcsNum + 1
 
-                                SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & UCase(PathOFName) & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & "VulnAttack" & vbCrLf & Server)
+                                SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & UCase(PathOFName) & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & "VulnAttack" & vbCrLf & ReportedHash)
                                 If IsHiddenOS = True Then
                                     SetAttribHiddenSystem(PathOFName)
                                 End If
@@ -906,14 +905,14 @@ Public Class Service1
             LastCRCReport = CRCFromDisk
 
 
-            SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & PathOFName & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & "NetworkAttack" & vbCrLf & Server)
+            SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & PathOFName & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & "NetworkAttack" & vbCrLf & ReportedHash)
             WriteLog("Suspicious network activity blocked", PathOFName, UCase(CRCFromDisk))
             BlockedProcsNum = BlockedProcsNum + 1
 
             Exit Sub
         End If
-        TheLeanedProcColl = New Collection
-        TheLeanedProcColl = LearnedProcCollection
+        LearnedHashes = New Collection
+        LearnedHashes = LearnedProcCollection
         LearnedProcsNameCollection = New Collection
         LearnedProcsNameCollection = LearnedProcNAMECollection
         If InStr(RTrim(LTrim(UCase(CommandLine))), ".VBS") > 0 Then
@@ -1006,12 +1005,12 @@ Public Class Service1
                 SetAttribNormal(PathOFName)
 
                 If IsHiddenOrSystem(PathOFName) Then
-                    GoTo SKIPIT
+                    GoTo AskProgramForHash
                 End If
                 IsHiddenOS = True
-                GoTo SKIPIT2
+                GoTo HashFileHere
             End If
-SKIPIT:
+AskProgramForHash:
             System.Threading.Monitor.Enter(HashLock)
             HashBack = Nothing
             SendMessage(TheIPCPipe, "NeedHash=" & PathOFName)
@@ -1042,17 +1041,17 @@ SKIPIT:
             CRCFromDisk = TempMD5Cut(1)
             TheCurrentDescription = Path.GetFileName(TempMD5Cut(0))
             ParentProcs = Path.GetFullPath(TheCurrentDescription)
-            Server = TempMD5Cut(2)
+            ReportedHash = TempMD5Cut(2)
             HashBack = Nothing
             System.Threading.Monitor.Exit(HashLock)
-            GoTo SKIPIT3
+            GoTo HashKnown
         End If
         CheckForDelay = False
-SKIPIT2:
+HashFileHere:
         CRCFromDisk = MD5File2(PathOFName)
         TheCurrentDescription = Path.GetFileName(RTrim(LTrim(PathOFName)))
-        Server = CRCFromDisk
-SKIPIT3:
+        ReportedHash = CRCFromDisk
+HashKnown:
 
         VersionInfo = System.Diagnostics.FileVersionInfo.GetVersionInfo(PathOFName)
 
@@ -1106,7 +1105,6 @@ SKIPIT3:
                 End If
             Next
 
-            CurrentProcess = Process.GetCurrentProcess()
             Exit Sub
         End If
 
@@ -1266,16 +1264,16 @@ SKIPIT3:
         BlackNamesProcCollection = New Collection
         BlackNamesProcCollection = BlackNameProcCollection
 
-        If TheLeanedProcColl.Count = 0 Then
+        If LearnedHashes.Count = 0 Then
             For Each Proc3 In Process.GetProcesses()
                 PathString2 = Replace(Proc3.MainModule.FileName, "\??\", Nothing)
                 CRCAll6 = MD5File2(PathString2)
                 ListAppsPath2 = CRCAll6
                 TheProcesses.Add(PathString2 & "!^!" & Proc3.Id & "!^!" & CRCAll6, PathString2 & "!^!" & Proc3.Id & "!^!" & CRCAll6)
-                If TheLeanedProcColl.Contains(ListAppsPath2) = True Then
+                If LearnedHashes.Contains(ListAppsPath2) = True Then
 
                 Else
-                    TheLeanedProcColl.Add(ListAppsPath2, ListAppsPath2)
+                    LearnedHashes.Add(ListAppsPath2, ListAppsPath2)
                     WriteLprocs(ListAppsPath2, False)
                 End If
             Next
@@ -1321,7 +1319,7 @@ SKIPIT3:
         End If
 
         If InStr(UCase(PathOFName), "SETUP") <> 0 Then
-            MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, Server) & "!*!" & CRCFromDisk)
+            MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, ReportedHash) & "!*!" & CRCFromDisk)
             If BitDepth64_32.GetBitDepth = 64 Then
                 QueueName = TheCMD & vbNullChar
                 CreateIPC(QueueName, proc2)
@@ -1333,7 +1331,7 @@ SKIPIT3:
             Exit Sub
         End If
         If InStr(UCase(PathOFName), "INSTALL") <> 0 Then
-            MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, Server) & "!*!" & CRCFromDisk)
+            MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, ReportedHash) & "!*!" & CRCFromDisk)
             If BitDepth64_32.GetBitDepth = 64 Then
                 QueueName = TheCMD & vbNullChar
                 CreateIPC(QueueName, proc2)
@@ -1346,7 +1344,7 @@ SKIPIT3:
         End If
 
         If InStr(UCase(PathOFName), "UNINSTALL") <> 0 Then
-            MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, Server) & "!*!" & CRCFromDisk)
+            MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, ReportedHash) & "!*!" & CRCFromDisk)
             If BitDepth64_32.GetBitDepth = 64 Then
                 QueueName = TheCMD & vbNullChar
                 CreateIPC(QueueName, proc2)
@@ -1359,7 +1357,7 @@ SKIPIT3:
 
         If CheckForDelay = False Then
             If InStr(UCase(VersionInfo.FileDescription), "SETUP") <> 0 Then
-                MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, Server) & "!*!" & CRCFromDisk)
+                MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, ReportedHash) & "!*!" & CRCFromDisk)
                 If BitDepth64_32.GetBitDepth = 64 Then
                     QueueName = TheCMD & vbNullChar
                     CreateIPC(QueueName, proc2)
@@ -1372,7 +1370,7 @@ SKIPIT3:
             End If
 
             If InStr(UCase(VersionInfo.FileDescription), "INSTALL") <> 0 Then
-                MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, Server) & "!*!" & CRCFromDisk)
+                MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, ReportedHash) & "!*!" & CRCFromDisk)
                 If BitDepth64_32.GetBitDepth = 64 Then
                     QueueName = TheCMD & vbNullChar
                     CreateIPC(QueueName, proc2)
@@ -1384,7 +1382,7 @@ SKIPIT3:
             End If
 
             If InStr(UCase(VersionInfo.FileDescription), "SELF-EXTRACTOR") <> 0 Then
-                MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, Server) & "!*!" & CRCFromDisk)
+                MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, ReportedHash) & "!*!" & CRCFromDisk)
                 If BitDepth64_32.GetBitDepth = 64 Then
                     QueueName = TheCMD & vbNullChar
                     CreateIPC(QueueName, proc2)
@@ -1396,7 +1394,7 @@ SKIPIT3:
             End If
 
             If InStr(UCase(PathOFName), ".MSI") <> 0 Then
-                MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, Server) & "!*!" & CRCFromDisk)
+                MiddleManRec.SetText("PossibleInstaller=" & PathOFName & "!*!" & CommandLine & "!*!" & VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, ReportedHash) & "!*!" & CRCFromDisk)
                 If BitDepth64_32.GetBitDepth = 64 Then
                     QueueName = TheCMD & vbNullChar
                     CreateIPC(QueueName, proc2)
@@ -1409,7 +1407,7 @@ SKIPIT3:
             End If
 
         End If
-        If TheLeanedProcColl.Contains(ListAppsPath) = True Then
+        If LearnedHashes.Contains(ListAppsPath) = True Then
             If BitDepth64_32.GetBitDepth = 64 Then
                 QueueName = IPCName & vbNullChar
                 CreateIPC(QueueName, proc2)
@@ -1427,7 +1425,7 @@ SKIPIT3:
         If CurrentMode = "Lockdown" Then
             If Dir(PathOFName, vbNormal) <> "" Then
                 If CheckForDelay = False Then
-                    VerifySigString = VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, Server)
+                    VerifySigString = VerifySigner(PathOFName, SessionId, PathOFName, CRCFromDisk, CommandLine, ReportedHash)
                     If VerifySigString = "Good" Then
                         If BitDepth64_32.GetBitDepth = 64 Then
                             QueueName = IPCName & vbNullChar
@@ -1448,7 +1446,7 @@ SKIPIT3:
                             BlockedThisLast = TheCurrentDescription
                             BlockedThisLastPath = TheFullDescription
                             LastCRCReport = CRCFromDisk
-                            SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & PathOFName & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & Server)
+                            SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & PathOFName & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & ReportedHash)
                             If BitDepth64_32.GetBitDepth = 64 Then
                                 QueueName = TheCMD & vbNullChar
                                 CreateIPC(QueueName, proc2)
@@ -1474,7 +1472,7 @@ SKIPIT3:
                 BlockedThisLast = TheCurrentDescription
                 BlockedThisLastPath = TheFullDescription
                 LastCRCReport = CRCFromDisk
-                SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & PathOFName & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & Server)
+                SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & PathOFName & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & ReportedHash)
                 If BitDepth64_32.GetBitDepth = 64 Then
                     QueueName = TheCMD & vbNullChar
                     CreateIPC(QueueName, proc2)
@@ -1495,7 +1493,7 @@ SKIPIT3:
                 BlockedThisLast = TheCurrentDescription
                 BlockedThisLastPath = TheFullDescription
                 LastCRCReport = CRCFromDisk
-                SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & PathOFName & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & "Invalid Certificate!" & vbCrLf & Server)
+                SendMessage(TheIPCPipe, "SessionID=" & SessionId & "!*!Blocked " & PathOFName & vbCrLf & CRCFromDisk & vbCrLf & CommandLine & vbCrLf & "Invalid Certificate!" & vbCrLf & ReportedHash)
                 If BitDepth64_32.GetBitDepth = 64 Then
                     QueueName = TheCMD & vbNullChar
                     CreateIPC(QueueName, proc2)
@@ -1521,11 +1519,11 @@ SKIPIT3:
                 QueueName = IPCName & vbNullChar
                 CreateIpcQueue(QueueName, proc2)
             End If
-            System.Threading.Monitor.Enter(TheLeanedProcColl)
-            If TheLeanedProcColl.Contains(ListAppsPath) = False Then
-                TheLeanedProcColl.Add(ListAppsPath, ListAppsPath)
+            System.Threading.Monitor.Enter(LearnedHashes)
+            If LearnedHashes.Contains(ListAppsPath) = False Then
+                LearnedHashes.Add(ListAppsPath, ListAppsPath)
             End If
-            System.Threading.Monitor.Exit(TheLeanedProcColl)
+            System.Threading.Monitor.Exit(LearnedHashes)
 
             WriteWhitelistMOD.WriteLprocs(ListAppsPath, False)
             If IsHiddenOS = True Then
@@ -1842,7 +1840,7 @@ SKIPIT3:
                 Case 64
                     UnInject64()
                 Case Else
-                    UninjectLibraryA(&HFFFFFFED, "bp_in.dll", 20000)
+                    UninjectLibraryA(ALL_SESSIONS, "bp_in.dll", 20000)
 
             End Select
 
@@ -1856,7 +1854,7 @@ SKIPIT3:
             Case 64
                 UnInject64()
             Case Else
-                UninjectLibraryA(&HFFFFFFED, "bp_in.dll", 20000)
+                UninjectLibraryA(ALL_SESSIONS, "bp_in.dll", 20000)
         End Select
 
         SendMessage("", "SafeShut")
@@ -1921,10 +1919,10 @@ SKIPIT3:
     End Sub
     Public Shared Sub SaveIniSettings()
         On Error Resume Next
-        Dim Derp As IniFile
+        Dim SettingsFile As IniFile
 
-        Derp = New IniFile(InstallDirIS & "Settings.ini")
-        Derp.WriteString("LastMode", "ModeIs", Service1.CurrentMode)
+        SettingsFile = New IniFile(InstallDirIS & "Settings.ini")
+        SettingsFile.WriteString("LastMode", "ModeIs", Service1.CurrentMode)
 
     End Sub
     Private Shared Function ReadToCharFromLeft(ByVal LookForThisChar As String, ByVal TheString As String) As String
