@@ -76,7 +76,7 @@ Partial Public Class Form1
         On Error Resume Next
         If DetectedGrid.Rows.Count > 1000 Then DetectedGrid.RemoveItem(1)
         DetectedGrid.AddItem(Type & vbTab & Action & vbTab & Threat & vbTab & Location & vbTab & Rating)
-        If SaveToFile = True Then DetectedGrid.SaveGrid(InstallDirIS & "Detected.dat", CType(3, FileFormatEnum), FileFlags.None)
+        If SaveToFile = True Then DetectedGrid.SaveGrid(InstallDirIS & "Detected.dat", FileFormatEnum.Binary, FileFlags.None)
     End Sub
     Public Sub MD5Thread()
         On Error Resume Next

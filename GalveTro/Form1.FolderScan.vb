@@ -151,8 +151,7 @@ Partial Public Class Form1
             ' an Integer.
             ClientSocket.Connect(ScanGateways.Item(1).ToString, "7600")
             Dim sw As New System.IO.StreamWriter(ClientSocket.GetStream())
-            Dim _alives As String = "Alive"
-            sw.WriteLine(_alives)
+            sw.WriteLine("Alive")
             sw.Flush()
             Dim _timeoutso As Integer = 5000
             Dim CounterV As Integer = 0
@@ -177,7 +176,7 @@ Partial Public Class Form1
                         Exit Do
                     End If
                 End If
-                If CounterV > 5000 Then Exit Do
+                If CounterV > _timeoutso Then Exit Do
             Loop
         Catch
         Finally
@@ -188,8 +187,7 @@ Partial Public Class Form1
         Try
             ClientSocket.Connect(ScanGateways.Item(2).ToString, "7600")
             Dim sw As New System.IO.StreamWriter(ClientSocket.GetStream())
-            Dim _alives As String = "Alive"
-            sw.WriteLine(_alives)
+            sw.WriteLine("Alive")
             sw.Flush()
             Dim _timeoutso As Integer = 5000
             Dim CounterV As Integer = 0
@@ -207,7 +205,7 @@ Partial Public Class Form1
                         Exit Do
                     End If
                 End If
-                If CounterV > 5000 Then Exit Do
+                If CounterV > _timeoutso Then Exit Do
             Loop
         Catch
         Finally
@@ -218,8 +216,7 @@ Partial Public Class Form1
         Try
             ClientSocket.Connect(ScanGateways.Item(3).ToString, "7600")
             Dim sw As New System.IO.StreamWriter(ClientSocket.GetStream())
-            Dim _alives As String = "Alive"
-            sw.WriteLine(_alives)
+            sw.WriteLine("Alive")
             sw.Flush()
             Dim _timeoutso As Integer = 5000
             Dim CounterV As Integer = 0
@@ -237,7 +234,7 @@ Partial Public Class Form1
                         Exit Do
                     End If
                 End If
-                If CounterV > 5000 Then Exit Do
+                If CounterV > _timeoutso Then Exit Do
             Loop
         Catch
         Finally
@@ -248,8 +245,7 @@ Partial Public Class Form1
         Try
             ClientSocket.Connect(ScanGateways.Item(4).ToString, "7600")
             Dim sw As New System.IO.StreamWriter(ClientSocket.GetStream())
-            Dim _alives As String = "Alive"
-            sw.WriteLine(_alives)
+            sw.WriteLine("Alive")
             sw.Flush()
             Dim _timeoutso As Integer = 5000
             Dim CounterV As Integer = 0
@@ -267,7 +263,7 @@ Partial Public Class Form1
                         Exit Do
                     End If
                 End If
-                If CounterV > 5000 Then Exit Do
+                If CounterV > _timeoutso Then Exit Do
             Loop
         Catch
         Finally
@@ -278,8 +274,7 @@ Partial Public Class Form1
         Try
             ClientSocket.Connect(ScanGateways.Item(5).ToString, "7600")
             Dim sw As New System.IO.StreamWriter(ClientSocket.GetStream())
-            Dim _alives As String = "Alive"
-            sw.WriteLine(_alives)
+            sw.WriteLine("Alive")
             sw.Flush()
             Dim _timeoutso As Integer = 5000
             Dim CounterV As Integer = 0
@@ -297,7 +292,7 @@ Partial Public Class Form1
                         Exit Do
                     End If
                 End If
-                If CounterV > 5000 Then Exit Do
+                If CounterV > _timeoutso Then Exit Do
             Loop
         Catch
         Finally
@@ -308,8 +303,7 @@ Partial Public Class Form1
         Try
             ClientSocket.Connect(ScanGateways.Item(6).ToString, "7600")
             Dim sw As New System.IO.StreamWriter(ClientSocket.GetStream())
-            Dim _alives As String = "Alive"
-            sw.WriteLine(_alives)
+            sw.WriteLine("Alive")
             sw.Flush()
             Dim _timeoutso As Integer = 5000
             Dim CounterV As Integer = 0
@@ -327,7 +321,7 @@ Partial Public Class Form1
                         Exit Do
                     End If
                 End If
-                If CounterV > 5000 Then Exit Do
+                If CounterV > _timeoutso Then Exit Do
             Loop
         Catch
         Finally
@@ -338,8 +332,7 @@ Partial Public Class Form1
         Try
             ClientSocket.Connect(ScanGateways.Item(7).ToString, "7600")
             Dim sw As New System.IO.StreamWriter(ClientSocket.GetStream())
-            Dim _alives As String = "Alive"
-            sw.WriteLine(_alives)
+            sw.WriteLine("Alive")
             sw.Flush()
             Dim _timeoutso As Integer = 5000
             Dim CounterV As Integer = 0
@@ -357,7 +350,7 @@ Partial Public Class Form1
                         Exit Do
                     End If
                 End If
-                If CounterV > 5000 Then Exit Do
+                If CounterV > _timeoutso Then Exit Do
             Loop
         Catch
         Finally

@@ -142,7 +142,7 @@ Partial Public Class Form1
         If Dir(ImportPath, FileAttribute.Normal) = "" = False And System.IO.File.Exists(ImportPath) = True Then
             Try
                 Me.WhitelistGrid.Redraw = False
-                Me.WhitelistGrid.LoadGrid(ImportPath, 3, CType(2 ^ 5, C1.Win.C1FlexGrid.FileFlags))
+                Me.WhitelistGrid.LoadGrid(ImportPath, C1.Win.C1FlexGrid.FileFormatEnum.Binary, CType(2 ^ 5, C1.Win.C1FlexGrid.FileFlags))
                 Me.WhitelistGrid.Redraw = True
                 Me.WhitelistGrid.Refresh()
             Catch ex As Exception

@@ -44,7 +44,7 @@ Partial Public Class Form1
             End If
         End SyncLock
 
-        If CachedResult = CStr("700") Then GoTo ItemDone
+        If CachedResult = "700" Then GoTo ItemDone
 
         If Not CachedResult = LanguageConversionForImagePaths("System.String", "Unknown", "") Then
             If CachedResult = "1" Then
@@ -52,7 +52,7 @@ Partial Public Class Form1
             Else
                 Interlocked.Increment(ThreatCount)
             End If
-            If CachedResult > CType(1, Integer) Then
+            If CachedResult > 1 Then
                 ThreatsArray.Add("Virus!*!" & LanguageConversionForImagePaths("System.String", "Remove", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & CachedResult, "Virus!*!" & LanguageConversionForImagePaths("System.String", "Remove", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & CachedResult)
             Else
                 ThreatsArray.Add(LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & CachedResult, LanguageConversionForImagePaths("System.String", "Suspicious", "") & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & Path.GetFileName(TheFileOriginal) & "!*!" & Path.GetDirectoryName(TheFileOriginal) & "!*!" & CachedResult)
@@ -82,7 +82,7 @@ Partial Public Class Form1
                 Try
                     ClientSocket.Close()
                     ClientSocket = New TcpClient
-                    If Not ClientSocket.Connected Then ClientSocket.Connect(RandomServer, CType("7600", Integer))
+                    If Not ClientSocket.Connected Then ClientSocket.Connect(RandomServer, 7600)
                     SW1 = New System.IO.StreamWriter(ClientSocket.GetStream())
                     SW1.WriteLine("SingleFileScan=" & FileHash)
                     SW1.Flush()
@@ -103,7 +103,7 @@ Partial Public Class Form1
                     ShowScanningPaused()
                 End While
 
-                If Not ClientSocket.Available = CType("0", Double) Then
+                If Not ClientSocket.Available = 0 Then
                     SR1 = New System.IO.StreamReader(ClientSocket.GetStream())
                     TheText = SR1.ReadLine
                     If TheText = "SendFile" Then
@@ -123,7 +123,7 @@ Partial Public Class Form1
                         End Try
 
                         Try
-                            ClientSocket2.Connect(RandomServer, CType("7600", Integer))
+                            ClientSocket2.Connect(RandomServer, 7600)
                             SW2 = New System.IO.StreamWriter(ClientSocket2.GetStream())
                             SW2.WriteLine("SingleFileScanOnHand=" & FileNewName & Path.GetExtension(TheFileOriginal) & "!^!" & FileHash)
                             SW2.flush()
@@ -136,10 +136,10 @@ Partial Public Class Form1
 
                             System.Windows.Forms.Application.DoEvents()
 
-                            If Not ClientSocket2.Available = CType("0", Double) Then
+                            If Not ClientSocket2.Available = 0 Then
                                 SR2 = New System.IO.StreamReader(ClientSocket2.GetStream())
                                 TheText2 = SR2.ReadLine
-                                If TheText2 > CType(0, Integer) Then
+                                If TheText2 > 0 Then
 
                                     If TheText2 = 1 Then
                                         Interlocked.Increment(SuspiciousCount)

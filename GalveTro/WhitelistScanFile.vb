@@ -247,7 +247,7 @@ EndFunction:
                         Exit Do
                     End If
                 End If
-                If c > 5000 Then
+                If c > WaitTime Then
                     Exit Do
                 End If
                 If Form1.CancelWhitelist = True Then Exit Do
@@ -280,7 +280,7 @@ EndFunction:
                         Exit Do
                     End If
                 End If
-                If c > 5000 Then
+                If c > WaitTime Then
                     Exit Do
                 End If
                 If Form1.CancelWhitelist = True Then Exit Do
@@ -312,7 +312,7 @@ EndFunction:
                         Exit Do
                     End If
                 End If
-                If c > 5000 Then
+                If c > WaitTime Then
                     Exit Do
                 End If
                 If Form1.CancelWhitelist = True Then Exit Do
@@ -344,7 +344,7 @@ EndFunction:
                         Exit Do
                     End If
                 End If
-                If c > 5000 Then
+                If c > WaitTime Then
                     Exit Do
                 End If
                 If Form1.CancelWhitelist = True Then Exit Do
@@ -377,7 +377,7 @@ EndFunction:
                         Exit Do
                     End If
                 End If
-                If c > 5000 Then
+                If c > WaitTime Then
                     Exit Do
                 End If
                 If Form1.CancelWhitelist = True Then Exit Do
@@ -411,7 +411,7 @@ EndFunction:
                         Exit Do
                     End If
                 End If
-                If c > 5000 Then
+                If c > WaitTime Then
                     Exit Do
                 End If
                 If Form1.CancelWhitelist = True Then Exit Do
@@ -445,7 +445,7 @@ EndFunction:
                         Exit Do
                     End If
                 End If
-                If c > 5000 Then
+                If c > WaitTime Then
                     Exit Do
                 End If
                 If Form1.CancelWhitelist = True Then Exit Do
