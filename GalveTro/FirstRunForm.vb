@@ -250,9 +250,7 @@ Public Class FirstRunForm
         Form1.ScanGateways.Add("neptune.gateway.example", "neptune.gateway.example")
         Form1.ScanGateways.Add("pluto.gateway.example", "pluto.gateway.example")
 
-        Dim MelleDorService As System.ServiceProcess.ServiceController = New System.ServiceProcess.ServiceController
-
-        MelleDorService = New System.ServiceProcess.ServiceController("MelleDor Personal Edition")
+        Dim MelleDorService As New System.ServiceProcess.ServiceController("MelleDor Personal Edition")
         ' The service stays stopped through the connectivity wait and the quick scan. It is
         ' started again only after QuickScanButton_Click returns.
         MelleDorService.Stop()

@@ -25,8 +25,7 @@ Partial Public Class Form1
         Else
             NotifierMain.Visible = True
 
-            Dim Settings As New IniFile(Application.StartupPath & "\Settings.ini")
-            Settings = New IniFile(InstallDirIS & "Settings.ini")
+            Dim Settings As New IniFile(InstallDirIS & "Settings.ini")
             ' The lockdown timer starts only when NeedReboot is exactly "1".
             If Settings.GetString("NeedReboot", "NeedReboot", "0") = "1" Then
                 LockdownTimer.Enabled = True

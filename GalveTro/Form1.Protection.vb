@@ -388,11 +388,10 @@ ExitScan:
         MelleDorON()
         SetupGrid(11, 1) = True
         SaveAllSettings()
-        Dim ThisService As New ServiceProcess.ServiceController
+        Dim ThisService As New ServiceProcess.ServiceController("MelleDor Personal Edition")
         Dim iCounter As Integer = 0
 
         Dim LoopCounter
-        ThisService = New ServiceProcess.ServiceController("MelleDor Personal Edition")
         If ThisService.Status = ServiceProcess.ServiceControllerStatus.Stopped Then
             ThisService.Start()
             Do While iCounter < 100
@@ -450,9 +449,7 @@ ExitScan:
         End If
 
 
-        Dim IniSet As New IniFile(Application.StartupPath & "\Settings.ini")
-
-        IniSet = New IniFile(InstallDirIS & "Settings.ini")
+        Dim IniSet As New IniFile(InstallDirIS & "Settings.ini")
         If IniSet.GetString("IsFirstRun", "FirstRun", "1") = "1" Then NowProtected.Show()
         If Disable_Enable.Text = LanguageConversionForImagePaths("System.String", "Enable Protection", "") Then
             EnableProtection()

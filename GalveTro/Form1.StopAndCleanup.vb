@@ -125,8 +125,7 @@ Partial Public Class Form1
         FinishButton.Visible = True
         CleanupActivity.Visible = False
 
-        Dim SettingsFile As New IniFile(Application.StartupPath & "\Settings.ini")
-        SettingsFile = New IniFile(InstallDirIS & "Settings.ini")
+        Dim SettingsFile As New IniFile(InstallDirIS & "Settings.ini")
         ' The flag is read from Settings.ini in InstallDirIS. Only "1" shows RebootPop, and a
         ' missing key reads as "0".
         If SettingsFile.GetString("NeedReboot", "NeedReboot", "0") = "1" Then

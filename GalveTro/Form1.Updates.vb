@@ -302,8 +302,7 @@ Partial Public Class Form1
                         Else
                             Try
 
-                                Dim ServiceController2 = New ServiceController
-                                ServiceController2 = New ServiceController("MelleDor Personal Edition")
+                                Dim ServiceController2 = New ServiceController("MelleDor Personal Edition")
                                 If ServiceController2.Status = ServiceControllerStatus.Running Then
                                     Rename(InstallDirIS & "bp.exe", InstallDirIS & "bpold.exe")
                                     FileCopy(InstallDirIS & "Updates\bp.exe", InstallDirIS & "bp.exe")
