@@ -56,20 +56,20 @@ Partial Public Class Form1
         On Error Resume Next
         If QuarantinedGrid.RowSel = 0 Then Exit Sub
         Dim TheErrMsg As String : TheErrMsg = Nothing
-        Dim s4
-        Dim s0, s1, s2, qfrom As String : TheErrMsg = Nothing : qfrom = Nothing : s0 = Nothing : s1 = Nothing : s2 = Nothing
-        ' Column 3 holds "prefix!*!ext" and column 1 the original path. For example, s4 = {"abc",
-        ' "exe"} and s2 = "foo.exe" give InstallDirIS & "Quarantine\abc_foo.qar": as CleanupNOW
+        Dim QuarInfo
+        Dim QuarPrefix, OrigExt, OrigName, QuarPath As String : TheErrMsg = Nothing : QuarPath = Nothing : QuarPrefix = Nothing : OrigExt = Nothing : OrigName = Nothing
+        ' Column 3 holds "prefix!*!ext" and column 1 the original path. For example, QuarInfo = {"abc",
+        ' "exe"} and OrigName = "foo.exe" give InstallDirIS & "Quarantine\abc_foo.qar": as CleanupNOW
         ' named it, the last three characters become "qar".
-        s4 = Split(QuarantinedGrid(QuarantinedGrid.RowSel, 3), "!*!")
-        s0 = s4(0) & "_"
-        s1 = "." & s4(1)
-        s2 = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
-        qfrom = InstallDirIS & "Quarantine\" & s0 & Mid(s2, 1, Len(s2) - 3) & "qar"
+        QuarInfo = Split(QuarantinedGrid(QuarantinedGrid.RowSel, 3), "!*!")
+        QuarPrefix = QuarInfo(0) & "_"
+        OrigExt = "." & QuarInfo(1)
+        OrigName = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
+        QuarPath = InstallDirIS & "Quarantine\" & QuarPrefix & Mid(OrigName, 1, Len(OrigName) - 3) & "qar"
         ' The row is removed and Quar.dat saved even if Kill fails, because On Error Resume Next
         ' skips the failure.
         QuarantinedGrid.RemoveItem(QuarantinedGrid.RowSel)
-        Kill(qfrom)
+        Kill(QuarPath)
 
         QuarantinedGrid.SaveGrid(InstallDirIS & "Quar.dat")
     End Sub
@@ -77,24 +77,24 @@ Partial Public Class Form1
         On Error Resume Next
         If QuarantinedGrid.RowSel = 0 Then Exit Sub
         Dim i As Integer = 0
-        Dim s1 As String = Nothing
-        Dim s4 As Object
-        Dim s0, s2, _
-        qfrom, qto As String
-        s1 = Nothing : s2 = Nothing : qfrom = Nothing : qto = Nothing
+        Dim OrigExt As String = Nothing
+        Dim QuarInfo As Object
+        Dim QuarPrefix, OrigName, _
+        QuarPath, RestorePath As String
+        OrigExt = Nothing : OrigName = Nothing : QuarPath = Nothing : RestorePath = Nothing
         ' Row 0 is the header, so restoring starts at row 1.
         For i = 1 To QuarantinedGrid.Rows.Count - 1
             ' Builds the same quarantine file name as the single-item handlers, so all three must
             ' stay in step.
-            s4 = Split(QuarantinedGrid(i, 3), "!*!")
-            s0 = s4(0) & "_"
-            s1 = "." & s4(1)
-            s2 = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(i, 1))
-            qfrom = InstallDirIS & "Quarantine\" & s0 & Mid(s2, 1, Len(s2) - 3) & "qar"
-            qto = QuarantinedGrid(i, 1)
+            QuarInfo = Split(QuarantinedGrid(i, 3), "!*!")
+            QuarPrefix = QuarInfo(0) & "_"
+            OrigExt = "." & QuarInfo(1)
+            OrigName = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(i, 1))
+            QuarPath = InstallDirIS & "Quarantine\" & QuarPrefix & Mid(OrigName, 1, Len(OrigName) - 3) & "qar"
+            RestorePath = QuarantinedGrid(i, 1)
             ' File.Move fails if the target already exists. The failure is skipped and the loop
             ' continues.
-            File.Move(qfrom, qto)
+            File.Move(QuarPath, RestorePath)
         Next
         ' Quar.dat is deleted whether or not every move succeeded. The grid is then rebuilt from
         ' whatever remains.
@@ -106,19 +106,19 @@ Partial Public Class Form1
     Private Sub RestoreItemToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem8.Click, RestoreItemToolStripMenuItem.Click
         On Error Resume Next
         If QuarantinedGrid.RowSel = 0 Then Exit Sub
-        Dim s0, su, s1, qfrom, qto As String
-        Dim s4
-        s0 = Nothing : s1 = Nothing : qfrom = Nothing : qto = Nothing
-        su = Nothing
-        s4 = Split(QuarantinedGrid(QuarantinedGrid.RowSel, 3), "!*!")
-        s0 = s4(0) & "_"
-        s1 = "." & s4(1)
+        Dim QuarPrefix, OrigName, OrigExt, QuarPath, RestorePath As String
+        Dim QuarInfo
+        QuarPrefix = Nothing : OrigExt = Nothing : QuarPath = Nothing : RestorePath = Nothing
+        OrigName = Nothing
+        QuarInfo = Split(QuarantinedGrid(QuarantinedGrid.RowSel, 3), "!*!")
+        QuarPrefix = QuarInfo(0) & "_"
+        OrigExt = "." & QuarInfo(1)
 
-        su = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
-        qfrom = InstallDirIS & "Quarantine\" & s0 & Mid(su, 1, Len(su) - 3) & "qar"
-        qto = QuarantinedGrid(QuarantinedGrid.RowSel, 1)
+        OrigName = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
+        QuarPath = InstallDirIS & "Quarantine\" & QuarPrefix & Mid(OrigName, 1, Len(OrigName) - 3) & "qar"
+        RestorePath = QuarantinedGrid(QuarantinedGrid.RowSel, 1)
         ' If the move fails, the row is still removed and saved, because errors fall through.
-        File.Move(qfrom, qto)
+        File.Move(QuarPath, RestorePath)
         QuarantinedGrid.RemoveItem(QuarantinedGrid.RowSel)
         QuarantinedGrid.SaveGrid(InstallDirIS & "Quar.dat")
     End Sub
@@ -292,16 +292,16 @@ Partial Public Class Form1
     ''' unchanged key. Fewer than five fields raises an index error.
     ''' </summary>
     Private Sub ChangeThreatArrayAction(ByVal TheKey As String, ByVal ChangeActionTo As String)
-        Dim S9 As String() = Split(TheKey, "!*!")
+        Dim KeyFields As String() = Split(TheKey, "!*!")
         'Ignore, Remove, Quarantine
-        Dim IgKey As String = S9(0) & "!*!" & LanguageConversionForImagePaths("System.String", "Ignore", "") & "!*!" & S9(2) & "!*!" & S9(3) & "!*!" & S9(4)
-        Dim ReKey As String = S9(0) & "!*!" & LanguageConversionForImagePaths("System.String", "Remove", "") & "!*!" & S9(2) & "!*!" & S9(3) & "!*!" & S9(4)
-        Dim QuKey As String = S9(0) & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & S9(2) & "!*!" & S9(3) & "!*!" & S9(4)
+        Dim IgKey As String = KeyFields(0) & "!*!" & LanguageConversionForImagePaths("System.String", "Ignore", "") & "!*!" & KeyFields(2) & "!*!" & KeyFields(3) & "!*!" & KeyFields(4)
+        Dim ReKey As String = KeyFields(0) & "!*!" & LanguageConversionForImagePaths("System.String", "Remove", "") & "!*!" & KeyFields(2) & "!*!" & KeyFields(3) & "!*!" & KeyFields(4)
+        Dim QuKey As String = KeyFields(0) & "!*!" & LanguageConversionForImagePaths("System.String", "Quarantine", "") & "!*!" & KeyFields(2) & "!*!" & KeyFields(3) & "!*!" & KeyFields(4)
         ' A SortedList lookup returns Nothing for a missing key. Only the variant actually stored
         ' is updated, and its key keeps the old action while only the value changes.
-        If ThreatsArray(IgKey) <> Nothing Then ThreatsArray(IgKey) = S9(0) & "!*!" & ChangeActionTo & "!*!" & S9(2) & "!*!" & S9(3) & "!*!" & S9(4)
-        If ThreatsArray(ReKey) <> Nothing Then ThreatsArray(ReKey) = S9(0) & "!*!" & ChangeActionTo & "!*!" & S9(2) & "!*!" & S9(3) & "!*!" & S9(4)
-        If ThreatsArray(QuKey) <> Nothing Then ThreatsArray(QuKey) = S9(0) & "!*!" & ChangeActionTo & "!*!" & S9(2) & "!*!" & S9(3) & "!*!" & S9(4)
+        If ThreatsArray(IgKey) <> Nothing Then ThreatsArray(IgKey) = KeyFields(0) & "!*!" & ChangeActionTo & "!*!" & KeyFields(2) & "!*!" & KeyFields(3) & "!*!" & KeyFields(4)
+        If ThreatsArray(ReKey) <> Nothing Then ThreatsArray(ReKey) = KeyFields(0) & "!*!" & ChangeActionTo & "!*!" & KeyFields(2) & "!*!" & KeyFields(3) & "!*!" & KeyFields(4)
+        If ThreatsArray(QuKey) <> Nothing Then ThreatsArray(QuKey) = KeyFields(0) & "!*!" & ChangeActionTo & "!*!" & KeyFields(2) & "!*!" & KeyFields(3) & "!*!" & KeyFields(4)
     End Sub
     Private Sub ThreatGrid_AfterEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles ThreatGrid.AfterEdit
         On Error Resume Next
