@@ -195,10 +195,8 @@ Partial Public Class Form1
             VerFile = New StreamReader(InstallDirIS & "Updates\ver.dat")
             Dim VerOnline() As String = Split(VerFile.ReadLine, ".")
             Dim VERInstalled() As String = Split(Application.ProductVersion, ".")
-            Dim VerInstalledSum As Integer = Val(VERInstalled(0)) + Val(VERInstalled(1)) + Val(VERInstalled(2)) + Val(VERInstalled(3))
-            Dim VerOnlineSum As Integer = Val(VerOnline(0)) + Val(VerOnline(1)) + Val(VerOnline(2)) + Val(VerOnline(3))
 
-            If VerInstalledSum <> VerOnlineSum OrElse Val(VERInstalled(0)) <> Val(VerOnline(0)) OrElse Val(VERInstalled(1)) <> Val(VerOnline(1)) OrElse Val(VERInstalled(2)) <> Val(VerOnline(2)) OrElse Val(VERInstalled(3)) <> Val(VerOnline(3)) Then
+            If Val(VERInstalled(0)) <> Val(VerOnline(0)) OrElse Val(VERInstalled(1)) <> Val(VerOnline(1)) OrElse Val(VERInstalled(2)) <> Val(VerOnline(2)) OrElse Val(VERInstalled(3)) <> Val(VerOnline(3)) Then
                 If WindowState = FormWindowState.Minimized Then
                     NotifierMain.BalloonTipIcon = ToolTipIcon.Info
                     NotifierMain.BalloonTipTitle = "MelleDor Security"
@@ -280,7 +278,6 @@ Partial Public Class Form1
                         Try
                             Dim DidDownloadFile As Boolean = DownloadChunks(HomeUpdatesLocation & "/" & LCase(UpdateFile), UpdateStatus, InstallDirIS & "Updates\" & UpdateFile)
                             If DidDownloadFile = False Then
-                                Try : ServiceController.Start() : Catch : End Try
                                 GoTo UpdateFinished
                             End If
                         Catch
