@@ -148,13 +148,11 @@ Partial Public Class Form1
         If Result = Nothing OrElse Not DownloadChunksNoPbar("http://" & Server & ":7601/ScanMe/" & "DONE_" & Result, InstallDirIS & ResultsName & ".dat") Then
             MsgBox(LanguageConversionForImagePaths("System.String", "Please connect to the internet before scanning your computer.", ""), MsgBoxStyle.Information)
             StopScan = True
-            Kill(Application.StartupPath & "\" & HashListName & ".dat")
-            Kill(Application.StartupPath & "\" & ResultsName & ".dat")
-            Exit Sub
+        Else
+            FirstRunForm.TheOfSteps = "5 - 6"
+            RemoveGoodsFromMainList(Application.StartupPath & "\" & ResultsName & ".dat")
+            FirstRunForm.TheOfSteps = "6 - 6"
         End If
-        FirstRunForm.TheOfSteps = "5 - 6"
-        RemoveGoodsFromMainList(Application.StartupPath & "\" & ResultsName & ".dat")
-        FirstRunForm.TheOfSteps = "6 - 6"
         Kill(Application.StartupPath & "\" & HashListName & ".dat")
         Kill(Application.StartupPath & "\" & ResultsName & ".dat")
     End Sub
