@@ -36,9 +36,9 @@ Public Class ProcessCheckTests
         Service1.MiddleManRec = New MiddleMan
     End Sub
 
-    Private Function Launch(ByVal Mode As String, Optional ByVal Target As String = Nothing) As String
+    Private Function Launch(ByVal Mode As String, Optional ByVal Target As String = Nothing, Optional ByVal Parent As String = "/BIN/BASH") As String
         Service1.CurrentMode = Mode
-        Return ImportedFunctions.PostLaunchRequest("/BIN/BASH", If(Target, Program), "", 20000)
+        Return ImportedFunctions.PostLaunchRequest(Parent, If(Target, Program), "", 20000)
     End Function
 
     <Test>
@@ -93,8 +93,7 @@ Public Class ProcessCheckTests
     Public Sub CommandShellFromTheBrowserIsDeniedAndTheServiceGoesOn()
         Dim Shell As String = Folder & "CMD.EXE"
         File.WriteAllText(Shell, Shell)
-        Service1.CurrentMode = "Discovery"
-        Assert.AreEqual("denied", ImportedFunctions.PostLaunchRequest(Folder & "IEXPLORE.EXE", Shell, "", 20000))
+        Assert.AreEqual("denied", Launch("Discovery", Shell, Folder & "IEXPLORE.EXE"))
         Assert.AreEqual("allowed", Launch("Discovery"))
     End Sub
 
