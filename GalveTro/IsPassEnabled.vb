@@ -34,7 +34,7 @@ Module IsPassEnabled
 
         OurRegKey.SetValue("Secure", "2600", RegistryValueKind.String)
 
-        OurRegKey.SetValue("String", EncDecMOD.Encrypt(Password, "ENCRYPTION_KEY_PLACEHOLDER"), RegistryValueKind.String)
+        OurRegKey.SetValue("String", HashPassword(Password), RegistryValueKind.String)
 
 
         OurRegKey.Close()
@@ -60,7 +60,7 @@ Module IsPassEnabled
 
         OurRegKey.SetValue("Secure", "n00b", RegistryValueKind.String)
 
-        OurRegKey.SetValue("String", EncDecMOD.Encrypt(Password, "ENCRYPTION_KEY_PLACEHOLDER"), RegistryValueKind.String)
+        OurRegKey.SetValue("String", HashPassword(Password), RegistryValueKind.String)
 
 
         OurRegKey.Close()
@@ -81,12 +81,30 @@ Module IsPassEnabled
         StoredPasswordEncrypted = OurRegKey.GetValue("String", "n00b", RegistryValueOptions.DoNotExpandEnvironmentNames)
         OurRegKey.Close()
 
-        If EncDecMOD.Decrypt(StoredPasswordEncrypted, "ENCRYPTION_KEY_PLACEHOLDER") = Password Then
+        ' The stored value is "salt:hash". A value without ":" was stored encrypted before.
+        Dim StoredParts() As String = Split(StoredPasswordEncrypted, ":")
+        If UBound(StoredParts) = 1 AndAlso HashPassword(Password, Convert.FromBase64String(StoredParts(0))) = StoredPasswordEncrypted Then
+            IsPassGood = True
+        ElseIf UBound(StoredParts) = 0 AndAlso EncDecMOD.Decrypt(StoredPasswordEncrypted, "ENCRYPTION_KEY_PLACEHOLDER") = Password Then
             IsPassGood = True
         Else
             IsPassGood = False
         End If
 
+    End Function
+
+    ''' <summary>
+    ''' Returns "salt:hash" for Password, the hash derived with PBKDF2; Salt is a new random one
+    ''' when none is given.
+    ''' </summary>
+    Private Function HashPassword(ByVal Password As String, Optional ByVal Salt() As Byte = Nothing) As String
+        If Salt Is Nothing Then
+            ReDim Salt(15)
+            RandomNumberGenerator.Create().GetBytes(Salt)
+        End If
+        Using Derived As New Rfc2898DeriveBytes(Password, Salt, 10000)
+            Return Convert.ToBase64String(Salt) & ":" & Convert.ToBase64String(Derived.GetBytes(32))
+        End Using
     End Function
 
 End Module
