@@ -222,8 +222,11 @@ Partial Public Class Form1
 
 
                     For Each process2 As Process In Process.GetProcesses
+                        Err.Description = ""
                         If UCase(process2.MainModule.FileName) = UCase(DirPath) Then
-                            process2.Kill()
+                            If Err.Description = "" Then
+                                process2.Kill()
+                            End If
                         End If
                     Next
 
@@ -289,8 +292,11 @@ Partial Public Class Form1
                 If File.Exists(DirPath) = True Then
 
                     For Each process2 As Process In Process.GetProcesses
+                        Err.Description = ""
                         If UCase(process2.MainModule.FileName) = UCase(DirPath) Then
-                            process2.Kill()
+                            If Err.Description = "" Then
+                                process2.Kill()
+                            End If
                         End If
                     Next
 
@@ -412,9 +418,9 @@ Partial Public Class Form1
 
             Try
                 ' A process whose main module cannot be read throws here, and the empty Catch
-                ' skips it. The match is a substring test on the upper-cased module path, and the
-                ' first hit returns True.
-                If UCase(proc.MainModule.FileName).Contains(name) Then
+                ' skips it. The match is a substring test of the upper-cased name on the
+                ' upper-cased module path, and the first hit returns True.
+                If UCase(proc.MainModule.FileName).Contains(UCase(name)) Then
                     Return True
                 End If
             Catch

@@ -82,8 +82,9 @@ Partial Public Class Form1
         Dim QuarPrefix, OrigName, _
         QuarPath, RestorePath As String
         OrigExt = Nothing : OrigName = Nothing : QuarPath = Nothing : RestorePath = Nothing
-        ' Row 0 is the header, so restoring starts at row 1.
-        For i = 1 To QuarantinedGrid.Rows.Count - 1
+        ' Row 0 is the header, so restoring stops at row 1. Going from the last row up, a removed
+        ' row leaves the rows still to come in place.
+        For i = QuarantinedGrid.Rows.Count - 1 To 1 Step -1
             ' Builds the same quarantine file name as the single-item handlers, so all three must
             ' stay in step.
             QuarInfo = Split(QuarantinedGrid(i, 3), "!*!")
@@ -92,13 +93,15 @@ Partial Public Class Form1
             OrigName = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(i, 1))
             QuarPath = InstallDirIS & "Quarantine\" & QuarPrefix & Mid(OrigName, 1, Len(OrigName) - 3) & "qar"
             RestorePath = QuarantinedGrid(i, 1)
-            ' File.Move fails if the target already exists. The failure is skipped and the loop
-            ' continues.
+            ' File.Move fails if the target already exists. The failure is skipped, the row is kept
+            ' and the loop continues.
             File.Move(QuarPath, RestorePath)
+            If File.Exists(QuarPath) = False Then QuarantinedGrid.RemoveItem(i)
         Next
-        ' Quar.dat is deleted whether or not every move succeeded. The grid is then rebuilt from
-        ' whatever remains.
+        ' Quar.dat is deleted and written again with the rows whose move failed. The grid is then
+        ' rebuilt from it.
         Kill(InstallDirIS & "Quar.dat")
+        If QuarantinedGrid.Rows.Count > 1 Then QuarantinedGrid.SaveGrid(InstallDirIS & "Quar.dat")
         BuildQuarantinedEvents()
     End Sub
 
@@ -117,8 +120,9 @@ Partial Public Class Form1
         OrigName = MiddleMan.ReadToCharFromRight("\", QuarantinedGrid(QuarantinedGrid.RowSel, 1))
         QuarPath = InstallDirIS & "Quarantine\" & QuarPrefix & Mid(OrigName, 1, Len(OrigName) - 3) & "qar"
         RestorePath = QuarantinedGrid(QuarantinedGrid.RowSel, 1)
-        ' If the move fails, the row is still removed and saved, because errors fall through.
+        ' If the move fails, the quarantined file is still there, and the row is kept.
         File.Move(QuarPath, RestorePath)
+        If File.Exists(QuarPath) Then Exit Sub
         QuarantinedGrid.RemoveItem(QuarantinedGrid.RowSel)
         QuarantinedGrid.SaveGrid(InstallDirIS & "Quar.dat")
     End Sub

@@ -44,6 +44,11 @@ Public Class ScanTests
         Main.FolderScanOnDemand()
         Assert.AreEqual(1, Form1.ThreatsArray.Count)
         Assert.AreEqual("Virus!*!Remove!*!bad.js!*!" & Folder & "!*!6", Form1.ThreatsArray.GetKey(0))
+        ' A running threat is found whatever the case of its path.
+        Using Running As Process = Process.Start("sleep", "30")
+            Assert.IsTrue(Main.IsProcessAlive(Running.MainModule.FileName))
+            Running.Kill()
+        End Using
 
         Main.ThreatGrid(1, 1) = "Quarantine"
         GetType(Form1).GetMethod("ThreatGrid_AfterEdit", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Main, New Object() {Main.ThreatGrid, New C1.Win.C1FlexGrid.RowColEventArgs(1, 1)})
@@ -53,6 +58,13 @@ Public Class ScanTests
         Assert.IsTrue(File.Exists(Form1.InstallDirIS & "Detected.dat"))
 
         Main.QuarantinedGrid.Select(Main.QuarantinedGrid.Rows.Count - 1, 0, Main.QuarantinedGrid.Rows.Count - 1, 0, False)
+        ' A restore onto a file that is there again keeps the row, for one item and for all.
+        File.WriteAllText(Bad, "new")
+        Dim Rows As Integer = Main.QuarantinedGrid.Rows.Count
+        Raise(Main, "RestoreAllQuarantinedItemsToolStripMenuItem_Click")
+        Raise(Main, "RestoreItemToolStripMenuItem_Click")
+        Assert.AreEqual(Rows, Main.QuarantinedGrid.Rows.Count)
+        File.Delete(Bad)
         Raise(Main, "RestoreItemToolStripMenuItem_Click")
         Assert.IsTrue(File.Exists(Bad))
         File.Delete(Form1.InstallDirIS & "Quar.dat")
