@@ -54,9 +54,9 @@ Partial Public Class Form1
         If FirewallSwitchLabel.Text = "On" Then
             FirewallSwitchLabel.Text = "Off"
             FirewallSwitch.BackgroundImage = My.Resources.OffSwitch
-            ' Only build 7600 exactly works on MpsSvc. Every other build stops or starts
+            ' Builds from 7600 on work on MpsSvc. Every earlier build stops or starts
             ' SharedAccess instead.
-            If Environment.OSVersion.Version.Build = 7600 Then
+            If Environment.OSVersion.Version.Build >= 7600 Then
                 ' Stop and Start are called only from exactly Running or Stopped, so a service in
                 ' a pending state is left alone. Neither call waits for the service to reach its
                 ' new state.
@@ -80,7 +80,7 @@ Partial Public Class Form1
             Dim KeyNew1 As RegistryKey = Registry.LocalMachine.OpenSubKey("SYSTEM\ControlSet001\services\MpsSvc", True)
             KeyNew1.SetValue("Start", 2, RegistryValueKind.DWord)
             KeyNew1.Close()
-            If Environment.OSVersion.Version.Build = 7600 Then
+            If Environment.OSVersion.Version.Build >= 7600 Then
                 If _FirewallService.Status = ServiceControllerStatus.Stopped Then
                     _FirewallService.Start()
                 End If
