@@ -163,6 +163,7 @@ Public Class ApprovalForm
             Do While CertificateThread.IsAlive = True
                 ThreadTimeout = ThreadTimeout + 1
                 If ThreadTimeout > 1000 Then
+                    CertificateThread.Abort()
                     Form1.ThreatResult = "NotFound"
                     ThreadTimeout = 0
                     Exit Do
@@ -508,7 +509,9 @@ Public Class ApprovalForm
                 Catch
                 End Try
             End Try
-            Do While True
+            ' A gateway left unconnected, or silent for a minute (as ScanSingleFile waits), is given up.
+            Dim ReplyTime As Stopwatch = Stopwatch.StartNew()
+            Do While tcpclient2.Connected AndAlso ReplyTime.ElapsedMilliseconds < 60000
                 Thread.Sleep(3)
                 Application.DoEvents()
                 If tcpclient2.Available <> "0" Then
@@ -606,7 +609,9 @@ Public Class ApprovalForm
                 Catch
                 End Try
             End Try
-            Do While True
+            ' A gateway left unconnected, or silent for a minute (as ScanSingleFile waits), is given up.
+            Dim ReplyTime As Stopwatch = Stopwatch.StartNew()
+            Do While tcpclient2.Connected AndAlso ReplyTime.ElapsedMilliseconds < 60000
                 Thread.Sleep(3)
                 Application.DoEvents()
 
@@ -635,7 +640,7 @@ Public Class ApprovalForm
                         End Try
 
 
-                        Do While True
+                        Do While tcpclient.Connected AndAlso ReplyTime.ElapsedMilliseconds < 60000
                             Thread.Sleep(3)
                             Application.DoEvents()
 
@@ -707,13 +712,13 @@ Public Class ApprovalForm
 
             Dim footerBoundary As Byte() = System.Text.Encoding.ASCII.GetBytes((ChrW(13) + ChrW(10)) + "--" + boundaryString + (ChrW(13) + ChrW(10)))
 
-            Dim fileStream As FileStream = New FileStream((FileToUpload), FileMode.Open, FileAccess.Read)
+            Using fileStream As FileStream = New FileStream((FileToUpload), FileMode.Open, FileAccess.Read)
 
             Dim length As Long = FileHeaderLoc.Length + fileStream.Length + footerBoundary.Length
 
             requestObject.ContentLength = length
 
-            Dim requestStream As Stream = requestObject.GetRequestStream()
+            Using requestStream As Stream = requestObject.GetRequestStream()
 
             requestStream.Write(FileHeaderLoc, 0, FileHeaderLoc.Length)
 
@@ -735,6 +740,7 @@ Public Class ApprovalForm
 
 
             requestStream.Write(footerBoundary, 0, footerBoundary.Length)
+            End Using
 
             Dim webResponseObject As System.Net.WebResponse = requestObject.GetResponse()
 
@@ -745,6 +751,7 @@ Public Class ApprovalForm
             fileStream.Close()
             webResponseObject.Close()
             Return True
+            End Using
         Catch
         End Try
         Return False
@@ -868,6 +875,7 @@ Public Class ApprovalForm
         Me.ParentDied.Enabled = False
 
         If (MiddleMan.AskLastInstallerPath = "") Or (MiddleMan.AskLastInstallerPath = Nothing) Then
+            InTick = False
             Exit Sub
         End If
 

@@ -357,7 +357,9 @@ SkipThisFile:
 
 
             ' Polling with DoEvents keeps the calling thread's window messages pumped while the
-            ' server works. A set StopScan returns Nothing from inside the wait.
+            ' server works. A set StopScan, or a minute without a reply (as ScanSingleFile waits),
+            ' returns Nothing from inside the wait.
+            Dim ReplyTime As Stopwatch = Stopwatch.StartNew()
             Do
                 Thread.Sleep(3)
                 Application.DoEvents()
@@ -373,7 +375,7 @@ SkipThisFile:
                     Exit Do
                 End If
 
-                If StopScan = True Then
+                If StopScan = True OrElse ReplyTime.ElapsedMilliseconds > 60000 Then
                     myClient.Close()
                     Return Nothing
                 End If

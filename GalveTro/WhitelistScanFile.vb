@@ -43,6 +43,7 @@ Module WhitelistScanFile
             Threading.Thread.Sleep(3)
             Application.DoEvents()
             If ScanTime.ElapsedMilliseconds > TimeoutMS Then
+                ScanThread.Abort()
                 Return "Unknown"
             End If
             If Form1.CancelWhitelist = True Then Exit While
@@ -531,11 +532,11 @@ EndFunction:
             Dim PostData As String = sb.ToString()
             Dim bfPostData() As Byte = Encoding.UTF8.GetBytes(PostData)
             Dim bfLineEnd() As Byte = Encoding.ASCII.GetBytes(newLine & "--" & boundary & newLine)
-            Dim fs As New FileStream(FileToUpload, FileMode.Open, FileAccess.Read)
+            Using fs As New FileStream(FileToUpload, FileMode.Open, FileAccess.Read)
 
             Dim postLength As Long = bfPostData.Length + fs.Length + bfLineEnd.Length
             request.ContentLength = postLength
-            Dim requestStream As Stream = request.GetRequestStream()
+            Using requestStream As Stream = request.GetRequestStream()
 
             requestStream.Write(bfPostData, 0, bfPostData.Length)
 
@@ -553,6 +554,7 @@ EndFunction:
                 BytesRead = fs.Read(readbytes, 0, readbytes.Length)
             Loop
             requestStream.Write(bfLineEnd, 0, bfLineEnd.Length)
+            End Using
             Dim httpWebResponse As WebResponse = request.GetResponse()
             Dim responseStream As Stream = httpWebResponse.GetResponseStream()
             Dim responseReader As StreamReader = New StreamReader(responseStream)
@@ -560,6 +562,7 @@ EndFunction:
             fs.Close()
             httpWebResponse.Close()
             Return True
+            End Using
         Catch
             Return False
         End Try

@@ -81,11 +81,40 @@ Public Class ProcessCheckTests
             Assert.AreEqual(Hash, Main.WhitelistGrid(Last, 2))
             Assert.AreEqual("Allow", Main.WhitelistGrid(Last, 4))
             Assert.Contains(Hash, File.ReadAllLines(Folder & "bp_a.dat"))
+
+            ' The form closes when the installer has ended, also after a tick with no installer path.
+            Judge.Show()
+            Dim ParentDied As Reflection.MethodInfo = GetType(ApprovalForm).GetMethod("ParentDied_Tick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            MiddleMan.AskLastInstallerPath = ""
+            ParentDied.Invoke(Judge, {Judge, EventArgs.Empty})
+            MiddleMan.AskLastInstallerPath = Program
+            MiddleMan.AskInstallLaunchedPID = Process.Start("true")
+            MiddleMan.AskInstallLaunchedPID.WaitForExit()
+            ParentDied.Invoke(Judge, {Judge, EventArgs.Empty})
+            Assert.IsFalse(Judge.Visible)
         Finally
             Gateway.Kill()
             Judge.Dispose()
             Form1.InstallDirIS = Application.StartupPath & "\"
             Main.LoadWhitelistGrid()
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub SilentGatewayLeavesTheInstallerUnknownAfterAMinute()
+        Dim Gateway As Net.Sockets.TcpListener = StartTests.SlowGateway(Threading.Timeout.Infinite)
+        Form1.ScanGateways.Clear()
+        Form1.ScanGateways.Add("mercury.scangate.example", "mercury.scangate.example")
+        Dim Judge As New ApprovalForm
+        Dim Lookup As New Threading.Thread(Sub() GetType(ApprovalForm).GetMethod("LookupInstallItem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Judge, Nothing))
+        Lookup.Name = MD5_ver2.MD5File2(Program) & "!*!" & Program
+        Try
+            Lookup.Start()
+            Assert.IsTrue(Lookup.Join(90000), "the lookup ends")
+            Assert.AreEqual("Unknown", Judge.InstallResult)
+        Finally
+            Gateway.Stop()
+            Judge.Dispose()
         End Try
     End Sub
 

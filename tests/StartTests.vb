@@ -37,6 +37,30 @@ Public Class StartTests
         Return Started
     End Function
 
+    ''' <summary>
+    ''' A scan gateway on port 7600 that answers "Alive" with "Yes" at once, and any other request
+    ''' with "6" after Delay ms (Threading.Timeout.Infinite: never). Stop the listener to end it.
+    ''' </summary>
+    Public Shared Function SlowGateway(ByVal Delay As Integer) As Net.Sockets.TcpListener
+        Dim Listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 7600)
+        Listener.Server.SetSocketOption(Net.Sockets.SocketOptionLevel.Socket, Net.Sockets.SocketOptionName.ReuseAddress, True)
+        Listener.Start()
+        Threading.Tasks.Task.Run(Sub()
+                                     Do
+                                         Dim Client As Net.Sockets.TcpClient = Listener.AcceptTcpClient()
+                                         Threading.Tasks.Task.Run(Sub()
+                                                                      Using Client
+                                                                          Dim Writer As New StreamWriter(Client.GetStream()) With {.AutoFlush = True}
+                                                                          If New StreamReader(Client.GetStream()).ReadLine() = "Alive" Then Writer.WriteLine("Yes") : Return
+                                                                          Threading.Thread.Sleep(Delay)
+                                                                          Writer.WriteLine("6")
+                                                                      End Using
+                                                                  End Sub)
+                                     Loop
+                                 End Sub)
+        Return Listener
+    End Function
+
     <Test>
     Public Sub StartSetsInstallFolderAndBuildsSettingsGrid()
         Dim Main As Form1 = MainForm()

@@ -139,6 +139,18 @@ Public Class WhitelistTests
     End Sub
 
     <Test>
+    Public Sub FileScanPastItsTimeoutStaysUnknown()
+        Dim Gateway As Net.Sockets.TcpListener = StartTests.SlowGateway(3000)
+        Try
+            Assert.AreEqual("Unknown", WhitelistScanFile.ScanSingleFile(MakeFile("slow.exe"), 1500, 5000000))
+            Threading.Thread.Sleep(3000)
+            Assert.AreEqual("Unknown", WhitelistScanFile.ThreatResultStr, "the verdict that came after the timeout")
+        Finally
+            Gateway.Stop()
+        End Try
+    End Sub
+
+    <Test>
     Public Sub CancelStopsTheAdd()
         For Each Name As String In {"a", "b", "c", "d", "e", "f"} : MakeFile("many/" & Name & ".exe") : Next
         Dim Click As New Timer With {.Interval = 1}
