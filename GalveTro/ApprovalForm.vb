@@ -163,6 +163,7 @@ Public Class ApprovalForm
             Do While CertificateThread.IsAlive = True
                 ThreadTimeout = ThreadTimeout + 1
                 If ThreadTimeout > 1000 Then
+                    ' The lookup is stopped, so that its late answer cannot become the next installer's.
                     CertificateThread.Abort()
                     Form1.ThreatResult = "NotFound"
                     ThreadTimeout = 0
@@ -609,7 +610,7 @@ Public Class ApprovalForm
                 Catch
                 End Try
             End Try
-            ' A gateway left unconnected, or silent for a minute (as ScanSingleFile waits), is given up.
+            ' A gateway left unconnected, or silent for a minute after a request (as ScanSingleFile waits), is given up.
             Dim ReplyTime As Stopwatch = Stopwatch.StartNew()
             Do While tcpclient2.Connected AndAlso ReplyTime.ElapsedMilliseconds < 60000
                 Thread.Sleep(3)
@@ -634,6 +635,7 @@ Public Class ApprovalForm
                             objStreamWriter2 = New StreamWriter(tcpclient.GetStream)
                             objStreamWriter2.WriteLine("SingleFileScanOnHand=" + LookupGUID + IO.Path.GetExtension(InstallerPath) + "!^!" + FileMD5)
                             objStreamWriter2.flush()
+                            ReplyTime.Restart()
 
                         Catch
 

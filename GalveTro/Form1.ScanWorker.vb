@@ -91,16 +91,19 @@ Partial Public Class Form1
                 End Try
             End Try
 
+            ' A gateway silent for a minute (as ScanSingleFile waits), pauses aside, is given up.
+            Dim ReplyTime As Stopwatch = Stopwatch.StartNew()
             Try
             Do
                 Thread.Sleep(3)
                 System.Windows.Forms.Application.DoEvents()
 
-                If StopScan = True Then GoTo ItemDone
+                If StopScan = True OrElse ReplyTime.ElapsedMilliseconds > 60000 Then GoTo ItemDone
                 While PauseScan = True
                     System.Windows.Forms.Application.DoEvents()
                     Thread.Sleep(5)
                     ShowScanningPaused()
+                    ReplyTime.Restart()
                 End While
 
                 If Not ClientSocket.Available = 0 Then
@@ -127,6 +130,7 @@ Partial Public Class Form1
                             SW2 = New System.IO.StreamWriter(ClientSocket2.GetStream())
                             SW2.WriteLine("SingleFileScanOnHand=" & FileNewName & Path.GetExtension(TheFileOriginal) & "!^!" & FileHash)
                             SW2.flush()
+                            ReplyTime.Restart()
                         Catch
                             GoTo ItemDone
                         End Try
@@ -157,11 +161,12 @@ Partial Public Class Form1
                                 End If
                             End If
 
-                            If StopScan = True Then GoTo ItemDone
+                            If StopScan = True OrElse ReplyTime.ElapsedMilliseconds > 60000 Then GoTo ItemDone
                             While PauseScan = True
                                 System.Windows.Forms.Application.DoEvents()
                                 Thread.Sleep(5)
                                 ShowScanningPaused()
+                                ReplyTime.Restart()
                             End While
                         Loop
                     ElseIf TheText > "0" And TheText <> "700" Then

@@ -43,6 +43,7 @@ Module WhitelistScanFile
             Threading.Thread.Sleep(3)
             Application.DoEvents()
             If ScanTime.ElapsedMilliseconds > TimeoutMS Then
+                ' The worker is stopped, so that its late verdict cannot become the next file's.
                 ScanThread.Abort()
                 Return "Unknown"
             End If
